@@ -1,0 +1,56 @@
+Partial Class FRM_FK02_001
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnSearch As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents btnOk As System.Windows.Forms.Button
+    Friend WithEvents txtAimai As Ctl_GcColorText
+    Friend WithEvents btnClear As System.Windows.Forms.Button
+    Friend WithEvents spdMain As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdMain_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents lblBassui1_Rm As System.Windows.Forms.Label
+    Friend WithEvents lblBassui1 As System.Windows.Forms.Label
+    Friend WithEvents txtBassui1_Cd As Ctl_GcCdBox
+    Friend WithEvents lblJigyou As System.Windows.Forms.Label
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents lblZaikoYou As System.Windows.Forms.Label
+    Friend WithEvents bgWorker As System.ComponentModel.BackgroundWorker
+    Friend WithEvents radBassuiCd As Ctl_ColorRadio
+    Friend WithEvents radBassuiKm As Ctl_ColorRadio
+    Friend WithEvents radBassuiNm As Ctl_ColorRadio
+    Friend WithEvents lblHinTaisyo As System.Windows.Forms.Label
+    Friend WithEvents btnMa As System.Windows.Forms.Button
+    Friend WithEvents btnHa As System.Windows.Forms.Button
+    Friend WithEvents btnYa As System.Windows.Forms.Button
+    Friend WithEvents btnNa As System.Windows.Forms.Button
+    Friend WithEvents btnRa As System.Windows.Forms.Button
+    Friend WithEvents btnTa As System.Windows.Forms.Button
+    Friend WithEvents btnWa As System.Windows.Forms.Button
+    Friend WithEvents btnSa As System.Windows.Forms.Button
+    Friend WithEvents btnKa As System.Windows.Forms.Button
+    Friend WithEvents btnAa As System.Windows.Forms.Button
+    Friend WithEvents pnlHinTaisyo As System.Windows.Forms.Panel
+    Friend WithEvents lblFukumu As System.Windows.Forms.Label
+    Friend WithEvents btnSearchF4 As System.Windows.Forms.Button
+    Friend WithEvents txtHinBnrCd3 As Ctl_GcCdBox
+    Friend WithEvents lblHinBnrNm3 As System.Windows.Forms.Label
+    Friend WithEvents txtHinBnrCd2 As Ctl_GcCdBox
+    Friend WithEvents lblHinBnrNm2 As System.Windows.Forms.Label
+    Friend WithEvents lblHinBnr As System.Windows.Forms.Label
+    Friend WithEvents txtHinBnrCd1 As Ctl_GcCdBox
+    Friend WithEvents lblHinBnrNm1 As System.Windows.Forms.Label
+    Friend WithEvents chkSiborikomi As Ctl_ColorCheck
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents btnAlphaA As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaB As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaC As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaD As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaE As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaF As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaG As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaH As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaI As System.Windows.Forms.Button
+    Friend WithEvents btnAlphaJ As System.Windows.Forms.Button
+End Class
