@@ -206,9 +206,9 @@ Public Module Com07
                 ' 12346.
                 WW_Step = PI_Keta - WW_IntLen
                 If WW_Step < 0 Then
-                    WW_Num = COM07_MarumeEx(PI_Num, 0)
+                    WW_Num = COM07_MarumeEx(WW_Num, 0)
                 ElseIf WW_Step = 0 Then
-                    WW_Num = COM07_MarumeEx(PI_Num, 0)
+                    WW_Num = COM07_MarumeEx(WW_Num, 0)
                 Else
                     If WW_STR = "0" Then
                         ' Below 1, the count starts at the first non-zero decimal: 0.001234 with 2
@@ -223,7 +223,7 @@ Public Module Com07
                             Next
                             WW_DecPosi = WW_DecPosi + PI_Keta - 1
 
-                            WW_Num = COM07_MarumeEx(PI_Num, WW_DecPosi)
+                            WW_Num = COM07_MarumeEx(WW_Num, WW_DecPosi)
                         Else
                             WW_Num = WW_Num
                         End If
@@ -231,19 +231,19 @@ Public Module Com07
                         ' Otherwise the digits left after the integer part go to the fraction, so
                         ' 12.345 with 3 digits rounds at 1 decimal.
                         WW_DecPosi = PI_Keta - WW_IntLen
-                        WW_Num = COM07_MarumeEx(PI_Num, WW_DecPosi)
+                        WW_Num = COM07_MarumeEx(WW_Num, WW_DecPosi)
                     End If
                 End If
             Else
                 If WW_DecLen > PI_Keta Then
                     WW_Num = CDec(WW_STR & "." & Left(WW_DecStr, PI_Keta))
 
-                    ' Halves round to even: 2.5 at 0 places gives 2, 3.5 gives 4, and 1.25 at 1
-                    ' place gives 1.2. With no decimals kept, the parity comes from the last
-                    ' integer digit.
+                    ' Exact halves round to even: 2.5 at 0 places gives 2, 3.5 gives 4, and 1.25 at
+                    ' 1 place gives 1.2, while any non-zero digit after the 5 rounds up (2.51 gives
+                    ' 3). With no decimals kept, the parity comes from the last integer digit.
                     Select Case Mid(WW_DecStr, PI_Keta + 1, 1)
                         Case "5"
-                            If WW_DecLen >= PI_Keta + 1 Then
+                            If Mid(WW_DecStr, PI_Keta + 2).TrimEnd("0"c) = "" Then
                                 If PI_Keta = 0 Then
                                     Select Case Right(WW_STR, 1)
                                         Case "0", "2", "4", "6", "8"

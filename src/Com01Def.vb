@@ -23,6 +23,12 @@ Public Module Com01Def
         Cloud = 1
     End Enum
 
+    '外国フラグ
+    Public Enum Com01Def_gaikokuFlag As Integer
+        Nashi = 0
+        Ari = 1
+    End Enum
+
     Public C_cnnTimeout As Integer = 180
     Public C_sqlTimeout As Integer = 90
     Public C_lockTimeout As Integer = 9000

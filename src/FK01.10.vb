@@ -80,7 +80,7 @@ Partial Public Module FK01
             With MyDs.Tables(0)
                 For i = 0 To .Rows.Count - 1
                     With .Rows(i)
-                        mytyp.SetItem(PI_TanCd, PI_PgId, .Item("UNYO_KEY"), .Item("KEY_NM"), .Item("UNYO_VAL") _
+                        mytyp.SetItem(.Item("TAN_CD"), PI_PgId, .Item("UNYO_KEY"), .Item("KEY_NM"), .Item("UNYO_VAL") _
                                       , CType(.Item("HENKO_OK"), Integer), CType(.Item("HYOJI_OK"), Integer) _
                                       , .Item("BIKOU_1"), .Item("BIKOU_2"), .Item("BIKOU_3"))
 

@@ -461,9 +461,9 @@ STEP_EXIT:
             ' "K01" end the path with "2-01-5-K01". Passing Nothing for either throws, shows a
             ' message and returns "".
             If PI_Faq_VerNo.Trim() <> "" AndAlso PI_Faq_UserId.Trim() <> "" Then
-                strFaq_Url = "https://faq.example/Home/Index/2-01-" & PI_Faq_VerNo & "-" & PI_Faq_UserId
+                strFaq_Url = GC_FAQ_URL_COMMON & GC_FAQ_URL_ADD & GC_FAQ_NO_LEVEL_1 & "-" & GC_FAQ_NO_LEVEL_2 & "-" & PI_Faq_VerNo & "-" & PI_Faq_UserId
             Else
-                strFaq_Url = "https://faq.example/Home/Index/?pkcd=01"
+                strFaq_Url = GC_FAQ_URL_COMMON & GC_FAQ_URL_ADD & "?pkcd=" & GC_FAQ_NO_LEVEL_2
             End If
         Catch ex As Exception
             Dim stkT As New StackTrace

@@ -69,7 +69,7 @@ Partial Public Module FK01
 
             dstWk = New DataSet
             rtn = gcnnMain.ExecuteAdapter(strSql, dstWk, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "プログラムテーブルの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -121,7 +121,7 @@ Partial Public Module FK01
 
             dstWk2 = New DataSet
             rtn = gcnnMain.ExecuteAdapter(strSql, dstWk2, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "担当者権限マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -190,7 +190,7 @@ Partial Public Module FK01
 
             dstWk = New DataSet
             rtn = gcnnMain.ExecuteAdapter(strSql, dstWk, "")
-            If rtn <> Com01Def.Com01Err.Suc And rtn <> Com01Def.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok And rtn <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "プログラムテーブルの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -332,10 +332,9 @@ Partial Public Module FK01
             dtmFrom = DateAdd(DateInterval.Year, -1, dtmKessan)
             dtmFrom = DateAdd(DateInterval.Day, 1, dtmFrom)
 
-            ' Each pass moves both ends on by one year. The loop stops once dtmFrom and the target
-            ' date fall in the same calendar year. Example: SETL_YMD 20231231 and date 20260310
-            ' step 20241231, 20251231, 20261231.
-            Do While DateDiff(DateInterval.Year, dtmFrom, dtmTo) >= 1
+            ' Each pass moves both ends on by one year. The loop stops once the closing date is on
+            ' or after the target date. Example: SETL_YMD 20240331 and date 20250310 give 20250331.
+            Do While dtmKessan < dtmTo
                 dtmKessan = DateAdd(DateInterval.Year, 1, dtmKessan)
                 dtmFrom = DateAdd(DateInterval.Year, 1, dtmFrom)
             Loop

@@ -82,7 +82,7 @@ Partial Module FK01
             ' This is an UPDATE only, so a row for this terminal, program and company must already
             ' exist for the mark to take effect.
             udtError = gcnnMain.RunSql(strSQL, intStat)
-            If (udtError <> Com01Def.Com01Err.Norm) Then
+            If (udtError <> Com01Def.Com01Err.Ok) Then
                 If (udtError = Com01Def.Com01Err.LockErr) Then
                     PO_ErrMsg = "ロックエラー"
                 Else
@@ -169,7 +169,7 @@ Partial Module FK01
             udtError = gcnnMain.ExecuteAdapter(strSQL, uapRecSet, "")
             ' Inv is not treated as an error here, so an empty result gives 0. Only LockErr
             ' returns -25; every other failure returns -255.
-            If udtError <> Com01Def.Com01Err.Norm And udtError <> Com01Def.Com01Err.Inv Then
+            If udtError <> Com01Def.Com01Err.Ok And udtError <> Com01Def.Com01Err.Inv Then
                 If (udtError = Com01Def.Com01Err.LockErr) Then
                     PO_ErrMsg = "起動PGテーブルがロックエラーです。"
                     FK01_FncCheckHyojiPG = -25
@@ -191,6 +191,7 @@ Partial Module FK01
                     ' GetWindowPlacement succeeds only for a live window, so handles left by
                     ' windows that have since closed are skipped. The first live handle wins and
                     ' is returned with 15.
+                    wp.Length = System.Runtime.InteropServices.Marshal.SizeOf(wp)
                     If GetWindowPlacement(neTmp, wp) Then
                         PO_hwnd = neTmp
                         FK01_FncCheckHyojiPG = 15       'さらに、この場合は起動エラーを返す
@@ -262,6 +263,7 @@ Partial Module FK01
 
             ' The return value is ignored. For an invalid handle, wp keeps its default showCmd of
             ' 0 and is set to 9 before SetWindowPlacement.
+            wp.Length = System.Runtime.InteropServices.Marshal.SizeOf(wp)
             GetWindowPlacement(PI_hwnd, wp)
 
             ' showCmd 3 is the maximized state and is kept so a maximized window is not shrunk;
@@ -305,6 +307,7 @@ Partial Module FK01
                 Exit Function
             End If
 
+            wp.Length = System.Runtime.InteropServices.Marshal.SizeOf(wp)
             GetWindowPlacement(PI_hwnd, wp)
             If wp.showCmd <> 3 Then '最大化されていない場合
                 wp.showCmd = 9
@@ -367,7 +370,7 @@ Partial Module FK01
             udtError = gcnnMain.ExecuteAdapter(strSQL, uapRecSet, "")
             ' Only codes below Norm count as a read failure. Inv is then checked separately and
             ' means there is no row for the company.
-            If udtError < Com01Def.Com01Err.Norm Then
+            If udtError < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "会社マスタの読み込みに失敗しました。"
                 Exit Function
             End If

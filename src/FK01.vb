@@ -1034,7 +1034,7 @@ Partial Public Module FK01
     ''' Both settings are created once, when the module is first used, and shared by every caller.
     ''' Master codes allow half-width characters, while slip numbers pass False for both options.
     ''' </summary>
-    Public gusrEditerCharSet_MstCd As New gtypCdTxtEditorCharSetting(blnKanzi:=False, blnHankaku:=True)
-    Public gusrEditerCharSet_DenNo As New gtypCdTxtEditorCharSetting(blnKanzi:=False, blnHankaku:=False)
+    Public gusrEditerCharSet_MstCd As New gtypCdTxtEditorCharSetting(PI_PermitKanaHalf:=False, PI_PermitKigo:=True)
+    Public gusrEditerCharSet_DenNo As New gtypCdTxtEditorCharSetting(PI_PermitKanaHalf:=False, PI_PermitKigo:=False)
 
 End Module

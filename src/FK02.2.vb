@@ -130,7 +130,7 @@ Partial Public Module FK02
                 ' Inv returns 15 with no message. Any other failure keeps -255 and shows the text
                 ' below. Exit Try still runs Finally, so the dataset is disposed and the CdTop
                 ' value cleared.
-                If wenmRtn <> Com01Def.Com01Err.Nml Then
+                If wenmRtn <> Com01Def.Com01Err.Ok Then
                     If wenmRtn = Com01Def.Com01Err.Inv Then
                         'DBにデータがいない仕入先
                         wintRtn = 15
@@ -421,7 +421,7 @@ Partial Public Module FK02
                 'SQL文の発行(納入先マスタをロック無し）
                 wenmRtn = FK01.gcnnMain.ExecuteAdapter(wstrSQL, wdstNOUNYUSAKI, "")
 
-                If wenmRtn <> Com01Def.Com01Err.Nml Then
+                If wenmRtn <> Com01Def.Com01Err.Ok Then
                     If wenmRtn = Com01Def.Com01Err.Inv Then
                         'DBにデータがいない納入先
                         wintRtn = 15
@@ -610,7 +610,7 @@ Partial Public Module FK02
                 'SQL文の発行(直送先マスタをロック無し）
                 wenmRtn = FK01.gcnnMain.ExecuteAdapter(wstrSQL, wdstCHOKUSOSAKI, "")
 
-                If wenmRtn <> Com01Def.Com01Err.Nml Then
+                If wenmRtn <> Com01Def.Com01Err.Ok Then
                     If wenmRtn = Com01Def.Com01Err.Inv Then
                         'DBにデータがいない直送先
                         wintRtn = 15

@@ -101,7 +101,7 @@ Partial Public Module FK02
                 ds = New DataSet
                 rtn = FK01.gcnnMain.ExecuteAdapter(strSQL1, ds, "")
 
-                If rtn = Com01Def.Com01Err.Succeed Then
+                If rtn = Com01Def.Com01Err.Ok Then
                     With gusrFK02_Unsou
                         ' Only the first returned row is copied, with each value trimmed.
                         .UNSOU_CD = ds.Tables(0).Rows(0).Item("UNSOU_CD").ToString.Trim
@@ -249,7 +249,7 @@ Partial Public Module FK02
                 ds = New DataSet
                 rtn = FK01.gcnnMain.ExecuteAdapter(strSQL1, ds, "")
 
-                If rtn = Com01Def.Com01Err.Succeed Then
+                If rtn = Com01Def.Com01Err.Ok Then
                     With gusrFK02_Soufu
                         .SOUFU_CD = ds.Tables(0).Rows(0).Item("SOUFU_CD").ToString.Trim
                         .SOUFU_NM1 = ds.Tables(0).Rows(0).Item("SOUFU_NM1").ToString.Trim
@@ -508,7 +508,7 @@ Partial Public Module FK02
                 ds = New DataSet
                 rtn = FK01.gcnnMain.ExecuteAdapter(strSQL1, ds, "")
 
-                If rtn = Com01Def.Com01Err.Succeed Then
+                If rtn = Com01Def.Com01Err.Ok Then
                     SetHinRec(ds.Tables(0).Rows(0), gusrFK02_Hin)
 
                     ds.Dispose() : ds = Nothing

@@ -188,7 +188,7 @@ Partial Public Module FK02
                     ' at -255 and shows the read error. Exit Try still runs Finally. After Nml the
                     ' first row is read straight away; if there is no row, that read throws and
                     ' the Catch reports it.
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                         ' Nop
                     Case Com01Def.Com01Err.Inv
                         rtn = 15
@@ -413,7 +413,7 @@ Partial Public Module FK02
                 Select Case gcnnMain.ExecuteAdapter(strSQL, dsIchiran, "")
                     ' Inv returns 15 without a message. Other statuses keep -255 and show the read
                     ' error through Finally.
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                         ' Nop
                     Case Com01Def.Com01Err.Inv
                         rtn = 15
@@ -543,7 +543,7 @@ Partial Public Module FK02
                 ' 事業所の取得
                 Select Case gcnnMain.ExecuteAdapter(strSQL, dsIchiran, "")
                     ' Inv gives 15 silently. Other statuses keep -255 and show the read error.
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                         ' Nop
                     Case Com01Def.Com01Err.Inv
                         rtn = 15

@@ -538,7 +538,7 @@ Partial Public Module FK02
                 '----------------------------
                 typErr = gcnnMain.ExecuteAdapter(strMsg, dstWork, "")
                 'データ読込失敗時
-                If typErr <> Com01Def.Com01Err.None Then
+                If typErr <> Com01Def.Com01Err.Ok Then
                     ' Inv is reported as 15 with no message. Every other error keeps -255, and its
                     ' message is shown in Finally.
                     If typErr = Com01Def.Com01Err.Inv Then
@@ -694,7 +694,7 @@ Partial Public Module FK02
                 '----------------------------
                 typErr = gcnnMain.ExecuteAdapter(strMsg, dstWork, "")
                 'データ読込失敗時
-                If typErr <> Com01Def.Com01Err.None Then
+                If typErr <> Com01Def.Com01Err.Ok Then
                     If typErr = Com01Def.Com01Err.Inv Then
                         intRtn = 15 'nothing
                     Else
@@ -839,7 +839,7 @@ Partial Public Module FK02
                 '----------------------------
                 typErr = gcnnMain.ExecuteAdapter(strMsg, dstWork, "")
                 'データ読込失敗時
-                If typErr <> Com01Def.Com01Err.None Then
+                If typErr <> Com01Def.Com01Err.Ok Then
                     If typErr = Com01Def.Com01Err.Inv Then
                         intRtn = 15 'nothing
                     Else
@@ -972,7 +972,7 @@ Partial Public Module FK02
                 '----------------------------
                 typErr = gcnnMain.ExecuteAdapter(strMsg, dstWork, "")
                 'データ読込失敗時
-                If typErr <> Com01Def.Com01Err.None Then
+                If typErr <> Com01Def.Com01Err.Ok Then
                     If typErr = Com01Def.Com01Err.Inv Then
                         intRtn = 15 'nothing
                     Else

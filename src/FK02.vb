@@ -227,7 +227,7 @@ Partial Public Module FK02
                     ' which is shown in Finally and leaves the return at -255.
                     intRtn = 15 'SQLエラーの場合はレコード未定義として返す
                     Exit Try
-                ElseIf intSQLRtn <> Com01Def.Com01Err.Suc Then
+                ElseIf intSQLRtn <> Com01Def.Com01Err.Ok Then
                     msg = "得意先マスタの読み込みに失敗しました。"
                     Exit Try
                 End If
@@ -425,7 +425,7 @@ Partial Public Module FK02
                 If intSQLRtn = Com01Def.Com01Err.Inv Then
                     intRtn = 15 'SQLエラーの場合はレコード未定義として返す
                     Exit Try
-                ElseIf intSQLRtn <> Com01Def.Com01Err.Suc Then
+                ElseIf intSQLRtn <> Com01Def.Com01Err.Ok Then
                     msg = "得意先マスタの読み込みに失敗しました。"
                     Exit Try
                 End If
@@ -696,7 +696,7 @@ Partial Public Module FK02
                     ' box.
                     intRtn = 15 'SQLエラーの場合はレコード未定義として返す
                     Exit Try
-                ElseIf intSQLRtn <> Com01Def.Com01Err.Suc Then
+                ElseIf intSQLRtn <> Com01Def.Com01Err.Ok Then
                     msg = "仕入先マスタの読み込みに失敗しました。"
                     Exit Try
                 End If

@@ -253,7 +253,7 @@ Partial Public Class FRM_FK02_001
             wiResult = FK01.gcnnMain.ExecuteAdapter(wstrSSql, m_ds, "")
 
             '正常に読み込めたかチェック
-            If wiResult <> Com01Def.Com01Err.Nml And _
+            If wiResult <> Com01Def.Com01Err.Ok And _
                wiResult <> Com01Def.Com01Err.Inv Then
                 wstrMsg = "得意先マスタの読み込みに失敗しました。"
             End If
@@ -376,7 +376,7 @@ Partial Public Class FRM_FK02_001
             wiResult = FK01.gcnnMain.ExecuteAdapter(wstrSSql, m_ds, "")
 
             '正常に読み込めたかチェック
-            If wiResult <> Com01Def.Com01Err.Nml And _
+            If wiResult <> Com01Def.Com01Err.Ok And _
                wiResult <> Com01Def.Com01Err.Inv Then
                 ' A separate message from the customer search, so the two searches can be told
                 ' apart when reading fails.

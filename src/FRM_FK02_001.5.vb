@@ -114,7 +114,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             WK_Err = FK01.gcnnMain.ExecuteAdapter(WK_Where2, m_ds, "")
-            If (WK_Err <> Com01Def.Com01Err.Suc) And (WK_Err <> Com01Def.Com01Err.Inv) Then
+            If (WK_Err <> Com01Def.Com01Err.Ok) And (WK_Err <> Com01Def.Com01Err.Inv) Then
                 WK_ErrMsg = "仕入先マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -235,7 +235,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             WK_Err = FK01.gcnnMain.ExecuteAdapter(WK_Where2, m_ds, "")
-            If (WK_Err <> Com01Def.Com01Err.Suc) And (WK_Err <> Com01Def.Com01Err.Inv) Then
+            If (WK_Err <> Com01Def.Com01Err.Ok) And (WK_Err <> Com01Def.Com01Err.Inv) Then
                 WK_ErrMsg = "仕入先マスタの読み込みに失敗しました。（支払先取得）"
                 Exit Sub
             End If
@@ -351,7 +351,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             WK_Err = FK01.gcnnMain.ExecuteAdapter(WK_Where2, m_ds, "")
-            If (WK_Err <> Com01Def.Com01Err.Suc) And (WK_Err <> Com01Def.Com01Err.Inv) Then
+            If (WK_Err <> Com01Def.Com01Err.Ok) And (WK_Err <> Com01Def.Com01Err.Inv) Then
                 WK_ErrMsg = "納入先マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -467,7 +467,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             WK_Err = FK01.gcnnMain.ExecuteAdapter(WK_Where2, m_ds, "")
-            If (WK_Err <> Com01Def.Com01Err.Suc) And (WK_Err <> Com01Def.Com01Err.Inv) Then
+            If (WK_Err <> Com01Def.Com01Err.Ok) And (WK_Err <> Com01Def.Com01Err.Inv) Then
                 WK_ErrMsg = "直送先マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -562,7 +562,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             WK_Err = FK01.gcnnMain.ExecuteAdapter(WK_Where2, m_ds, "")
-            If (WK_Err <> Com01Def.Com01Err.Suc) And (WK_Err <> Com01Def.Com01Err.Inv) Then
+            If (WK_Err <> Com01Def.Com01Err.Ok) And (WK_Err <> Com01Def.Com01Err.Inv) Then
                 WK_ErrMsg = "運送会社マスタの読み込みに失敗しました。"
                 Exit Sub
             End If
@@ -666,7 +666,7 @@ Partial Public Class FRM_FK02_001
             End If
 
             WK_Err = FK01.gcnnMain.ExecuteAdapter(WK_Where2, m_ds, "")
-            If (WK_Err <> Com01Def.Com01Err.Suc) And (WK_Err <> Com01Def.Com01Err.Inv) Then
+            If (WK_Err <> Com01Def.Com01Err.Ok) And (WK_Err <> Com01Def.Com01Err.Inv) Then
                 WK_ErrMsg = "送付元マスタの読み込みに失敗しました。"
                 Exit Sub
             End If

@@ -230,7 +230,7 @@ Partial Public Class FRM_FK02_001
                 retV = FK01.gcnnMain.ExecuteAdapter(strWhere_other, Me.m_ds, "")
 
                 '処理結果の判断'
-                If ((retV <> Com01Def.Com01Err.Succ) And (retV <> Com01Def.Com01Err.Inv)) Then
+                If ((retV <> Com01Def.Com01Err.Ok) And (retV <> Com01Def.Com01Err.Inv)) Then
                     strErrMsg = "商品マスタの読み込みに失敗しました。"
                 End If
             End If
@@ -294,7 +294,7 @@ Partial Public Class FRM_FK02_001
 
             '処理結果の判断'
 
-            If ((retV <> Com01Def.Com01Err.Succ) And (retV <> Com01Def.Com01Err.Inv)) Then
+            If ((retV <> Com01Def.Com01Err.Ok) And (retV <> Com01Def.Com01Err.Inv)) Then
                 strErrMsg = "摘要マスタの読み込みに失敗しました。"
             End If
 
@@ -366,7 +366,7 @@ Partial Public Class FRM_FK02_001
             retV = FK01.gcnnMain.ExecuteAdapter(strWhere_other, Me.m_ds, "")
 
             '処理結果の判断'
-            If ((retV <> Com01Def.Com01Err.Succ) And (retV <> Com01Def.Com01Err.Inv)) Then
+            If ((retV <> Com01Def.Com01Err.Ok) And (retV <> Com01Def.Com01Err.Inv)) Then
                 strErrMsg = "口座マスタの読み込みに失敗しました。"
             End If
 
@@ -442,7 +442,7 @@ Partial Public Class FRM_FK02_001
             retV = FK01.gcnnMain.ExecuteAdapter(strWhere_other, Me.m_ds, "")
 
             '処理結果の判断'
-            If ((retV <> Com01Def.Com01Err.Succ) And (retV <> Com01Def.Com01Err.Inv)) Then
+            If ((retV <> Com01Def.Com01Err.Ok) And (retV <> Com01Def.Com01Err.Inv)) Then
                 strErrMsg = "部署マスタの読み込みに失敗しました。"
             End If
 

@@ -24,12 +24,6 @@ Partial Public Class FRM_FK02_001
 
     '氏名の用のカナ変換用の配列
 
-    '曖昧検索区分
-    Enum enmAimai
-        AB
-        MP
-        EQ
-    End Enum
 
     '検索画面が開いた時の更新フラグの初期値（検索前の画面の「構成_設定」、「構成_完成」、「構成_無し」ボタン）
     Private m_init_KOUSEI_FL_CheckOn As Integer         '構成「設定」計上
