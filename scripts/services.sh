@@ -16,7 +16,7 @@ start_postgres() {
 
 # A fresh database with the schema and the rows the program needs.
 load_db() {
-  pkill -f "build/sqlserver/SqlServer.dll" && sleep 0.5
+  pkill -f "$ROOT/build/sqlserver/SqlServer.dll" && sleep 0.5
   dropdb --force --if-exists "$DB_NAME" && createdb -E UTF8 -T template0 "$DB_NAME" &&
     psql -q -v ON_ERROR_STOP=1 -d "$DB_NAME" -f "$ROOT/db/schema.sql" -f "$ROOT/db/data.sql"
 }
