@@ -49,28 +49,7 @@ Public Module SpdComm
                                            ByVal PI_Locked As Boolean, _
                                            ByVal PI_HAlign As CellHorizontalAlignment, _
                                            ByVal PI_VAlign As CellVerticalAlignment) As Integer
-        Dim intRet As Integer = -255
-
-        Try
-            PO_ErrMsg = ""
-
-            Dim styName As New NamedStyle(PI_StyleName)
-            With styName
-                .CellType = New FarPoint.Win.Spread.CellType.CheckBoxCellType
-                .HorizontalAlignment = PI_HAlign
-                .VerticalAlignment = PI_VAlign
-                .Locked = PI_Locked
-            End With
-            PI_Spd.NamedStyles.Add(styName)
-
-            intRet = 0
-        Catch ex As Exception
-            Dim objStackTrace As New StackTrace(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf _
-                  & objStackTrace.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf _
-                  & objStackTrace.GetFrame(0).GetMethod.Name
-        End Try
-        Return intRet
+        Return AddNamedStyle(PI_Spd, PI_StyleName, PO_ErrMsg, New FarPoint.Win.Spread.CellType.CheckBoxCellType, PI_Locked, PI_HAlign, PI_VAlign)
     End Function
 
     '-------------------------------------------------------------------------------
@@ -86,22 +65,28 @@ Public Module SpdComm
                                        ByVal PI_Locked As Boolean, _
                                        ByVal PI_HAlign As CellHorizontalAlignment, _
                                        ByVal PI_VAlign As CellVerticalAlignment) As Integer
+        Dim cellTypeText As New FarPoint.Win.Spread.CellType.TextCellType
+        With cellTypeText
+            .AcceptsArrowKeys = FarPoint.Win.SuperEdit.AcceptsArrowKeys.AllCases
+            .CharacterCasing = CharacterCasing.Normal
+            .CharacterSet = FarPoint.Win.Spread.CellType.CharacterSet.AllCharacters
+            .MaxLength = PI_MaxLength
+        End With
+        Return AddNamedStyle(PI_Spd, PI_StyleName, PO_ErrMsg, cellTypeText, PI_Locked, PI_HAlign, PI_VAlign)
+    End Function
+
+    ' セル型・配置・ロックの名前付きスタイルをSpreadに登録する（0=正常、-255=異常）
+    Private Function AddNamedStyle(ByVal PI_Spd As FpSpread, ByVal PI_StyleName As String, ByRef PO_ErrMsg As String, _
+                                   ByVal PI_CellType As FarPoint.Win.Spread.CellType.BaseCellType, ByVal PI_Locked As Boolean, _
+                                   ByVal PI_HAlign As CellHorizontalAlignment, ByVal PI_VAlign As CellVerticalAlignment) As Integer
         Dim intRet As Integer = -255
 
         Try
             PO_ErrMsg = ""
 
-            Dim cellTypeText As New FarPoint.Win.Spread.CellType.TextCellType
-            With cellTypeText
-                .AcceptsArrowKeys = FarPoint.Win.SuperEdit.AcceptsArrowKeys.AllCases
-                .CharacterCasing = CharacterCasing.Normal
-                .CharacterSet = FarPoint.Win.Spread.CellType.CharacterSet.AllCharacters
-                .MaxLength = PI_MaxLength
-            End With
-
             Dim styName As New NamedStyle(PI_StyleName)
             With styName
-                .CellType = cellTypeText
+                .CellType = PI_CellType
                 .HorizontalAlignment = PI_HAlign
                 .VerticalAlignment = PI_VAlign
                 .Locked = PI_Locked
