@@ -312,8 +312,8 @@ Partial Public Module FK02
 			' dialog receives the text without it.
 			If PI_ShowDisp = False Then strSql += "SELECT"
 			strSql += " *, "
-			' KOZA_SYU 1 gives 当座 and any other value, including 0 or 2, gives 普通.
-			strSql += " CASE KO.KOZA_SYU WHEN 1 THEN '当座' ELSE '普通' END AS KOZA_SYU_NM "
+			' KOZA_SYU 2 gives 当座 and any other value, 1 or an unset 0, gives 普通 (FKDef.genmKozaSyu).
+			strSql += " CASE KO.KOZA_SYU WHEN 2 THEN '当座' ELSE '普通' END AS KOZA_SYU_NM "
 			strSql += "FROM"
 			strSql += " M24_KOZA AS KO "
 			strSql += "WHERE"

@@ -404,6 +404,10 @@ Public Class FRM_FK02_002
                     gusrFK02_Souko.SOUKO_CD = Trim(dr("SOUKO_CD"))
                     gusrFK02_Souko.SOUKO_NM = Trim(dr("SOUKO_NM"))
                     gusrFK02_Souko.SOUKO_RM = Trim(dr("SOUKO_RM"))
+                    gusrFK02_Souko.JIGYOU_CD = Trim(dr("JIGYOU_CD"))
+                    gusrFK02_Souko.SOUKO_BNR_CD = Trim(dr("SOUKO_BNR_CD"))
+                    gusrFK02_Souko.EIG_TNT_CD = Trim(dr("EIG_TNT_CD"))
+                    gusrFK02_Souko.SOUKO_KBN = Trim(dr("SOUKO_KBN"))
                     gusrFK02_Souko.SIYO_KBN = CStr(dr("SIYO_KBN"))
                 Case FK02Mode.Tiku
                     gusrFK02_Tiku.BNR_CD = Trim(dr("BNR_CD"))
@@ -445,6 +449,7 @@ Public Class FRM_FK02_002
                     ' values.
                     gusrFK02_Tuka.TANKA_KETA = CInt(dr("TANKA_KETA"))
                     gusrFK02_Tuka.KIN_KETA = CInt(dr("KIN_KETA"))
+                    gusrFK02_Tuka.RATE = CDec(dr("RATE"))
                 Case FK02Mode.MitTekiyo
                     gusrFK02_MitTekiyo.BNR_CD = Trim(dr("BNR_CD"))
                     gusrFK02_MitTekiyo.BNR_NM = Trim(dr("BNR_NM"))

@@ -360,7 +360,7 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
-        Public Property ParseFormatInfo As System.Globalization.NumberFormatInfo
+        Public Property ParseFormatInfo As System.Globalization.NumberFormatInfo = New System.Globalization.NumberFormatInfo()
         Public Property ParseFormatString As String
 
         Private Sub Changed()
