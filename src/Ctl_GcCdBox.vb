@@ -1014,7 +1014,7 @@ Public Class Ctl_GcCdBox
                         If Me.Text.Trim <> .BNR_CD.Trim Then
                             Me.Modified = True
                             '口座マスタもTRIM入りのバージョンをコピー
-                            Me.Text = Trim(.BNR_NM)
+                            Me.Text = Trim(.BNR_CD)
                         End If
                     End If
                     If Not (m_RmLbl Is Nothing) Then
@@ -1034,7 +1034,7 @@ Public Class Ctl_GcCdBox
                     If Not (res = 15 And Not m_InvalidCdClear) Then
                         If Me.Text.Trim <> .BNR_CD.Trim Then
                             Me.Modified = True
-                            Me.Text = Trim(.BNR_NM)
+                            Me.Text = Trim(.BNR_CD)
                         End If
                     End If
                     If Not (m_RmLbl Is Nothing) Then

@@ -453,13 +453,13 @@ Partial Public Class FRM_FK02_001
 
             '並び替え
             If cboSortKey.SelectedIndex = 1 Then
-                If cboSortType.SelectedIndex = 0 Then
+                If cboSortType.SelectedIndex = 1 Then
                     WK_Where2 += "ORDER BY CS.CHOKUSO_KM DESC"
                 Else
                     WK_Where2 += "ORDER BY CS.CHOKUSO_KM ASC"
                 End If
             Else
-                If cboSortType.SelectedIndex = 0 Then
+                If cboSortType.SelectedIndex = 1 Then
                     WK_Where2 += "ORDER BY CS.CHOKUSO_CD DESC"
                 Else
                     WK_Where2 += "ORDER BY CS.CHOKUSO_CD ASC"

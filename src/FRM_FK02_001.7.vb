@@ -213,8 +213,7 @@ Partial Public Class FRM_FK02_001
                     'カラムタイトルの設定
                     SetColSirsk()
 
-                ' This mode binds the SIRSK_* columns and reuses the Sirsk column titles, so its
-                ' query must return those names.
+                ' This mode binds the SIRSK_* columns, so its query must return those names.
                 Case FK02Mode.Sihsk
                     'ルートシートの取得
                     Dim spdSht As SheetView = spdMain.ActiveSheet
@@ -226,7 +225,7 @@ Partial Public Class FRM_FK02_001
                     spdSht.BindDataColumn(enmSihsk.Nm1, "SIRSK_NM1")
                     spdSht.BindDataColumn(enmSihsk.Nm2, "SIRSK_NM2")
                     'カラムタイトルの設定
-                    SetColSirsk()
+                    SetColSihsk()
 
                 Case FK02Mode.Nounyu
                     'ルートシートの取得

@@ -7,7 +7,7 @@ Namespace GrapeCity.Win.Editors
     ''' <summary>
     ''' InputMan のテキストボックス。入力・貼り付けの文字を Format で制限し、MaxLengthUnit が Byte なら
     ''' MaxLength を Shift-JIS のバイト数で数える。変更の直前に TextChanging を起こす。
-    ''' SideButtons の DropDownButton は右端の小さなボタンで、押すと DropDownOpening を起こす。
+    ''' SideButtons の DropDownButton は右端の小さなボタンで、押すか F4 で DropDownOpening を起こす。
     ''' </summary>
     Public Class GcTextBox
         Inherits TextBox
@@ -122,6 +122,15 @@ Namespace GrapeCity.Win.Editors
         Protected Overrides Sub OnEnter(ByVal e As EventArgs)
             MyBase.OnEnter(e)
             If HighlightText Then SelectAll()
+        End Sub
+
+        ' F4 は使えるサイドボタンのあるボックスで、ボタンを押したのと同じく DropDownOpening を起こす
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If Not e.Handled AndAlso e.KeyData = Keys.F4 AndAlso SideButtons.Any(Function(b) b.Enabled) Then
+                OnSideButtonClick()
+                e.Handled = True
+            End If
         End Sub
 
         ' サイドボタンが押された。ドロップダウンの中身は持たないので、取り消されなくても何も開かない
