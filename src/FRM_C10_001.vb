@@ -789,7 +789,7 @@ Public Class FRM_C10_001
                     '列項目設定
                     '------------------------------------
                     For int1 = 0 To m_kinou.Count - 1
-                        .Cells(int1, enmCol.UnyoVal).Text = Trim(m_kinou(int1).UNYO_VAL)
+                        .Cells(int1, enmCol.UnyoVal).Text = Trim(m_kinou(int1).UNYO_VAL_New)
                         .Cells(int1, enmCol.KeyNm).Text = Trim(m_kinou.Item(int1).KEY_NM)
                         .Cells(int1, enmCol.ArrIdx).Text = Format(int1, "#0")
                         .Cells(int1, enmCol.HenkoOk).Value = m_kinou.Item(int1).HENKO_OK

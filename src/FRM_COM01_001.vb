@@ -63,6 +63,18 @@ Public Class FRM_COM01_001
     End Sub
 
     ''' <summary>
+    ''' 使用可否をウィンドウにも伝える。Mono は Application.Run で動く画面の Enabled の変更をウィンドウに伝えず、
+    ''' Load 中に使用不可にした状態（C10 は読み込み中そうする）のままマウスとキーを受け付けなくなるため。
+    ''' </summary>
+    Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
+        MyBase.OnEnabledChanged(e)
+        Dim xplat As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")     'Mono のみ
+        If xplat IsNot Nothing AndAlso IsHandleCreated Then
+            xplat.GetMethod("EnableWindow", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Handle, Enabled})
+        End If
+    End Sub
+
+    ''' <summary>
     ''' F1～F12 キーで、使用可のボタンを押す（修飾キー付きは対象外。Alt+F4 などはそのまま）
     ''' </summary>
     Private Sub FRM_COM01_001_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
