@@ -218,7 +218,7 @@ Namespace FarPoint.Win.Spread
             MyBase.OnMouseDoubleClick(e)
             Dim r, c As Integer
             If e.Button = MouseButtons.Left AndAlso HitCell(e.Location, r, c) Then
-                RaiseEvent CellDoubleClick(Me, New CellClickEventArgs(r, c))
+                RaiseEvent CellDoubleClick(Me, New CellClickEventArgs())
             End If
         End Sub
 

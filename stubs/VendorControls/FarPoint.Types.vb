@@ -181,14 +181,8 @@ Namespace FarPoint.Win.Spread
         Public ReadOnly Property Column As Integer
     End Class
 
-    ''' <summary>CellDoubleClick: the cell under the mouse.</summary>
+    ''' <summary>CellDoubleClick (its handlers read none of its members).</summary>
     Public Class CellClickEventArgs
         Inherits EventArgs
-        Friend Sub New(row As Integer, column As Integer)
-            Me.Row = row
-            Me.Column = column
-        End Sub
-        Public ReadOnly Property Row As Integer
-        Public ReadOnly Property Column As Integer
     End Class
 End Namespace
