@@ -103,7 +103,7 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
-        Public Property ActiveColumnIndex As Integer
+        Friend Property ActiveColumnIndex As Integer
             Get
                 Return m_activeCol
             End Get

@@ -236,7 +236,7 @@ Namespace FarPoint.Win.Spread
             Dim cel = sh.GetCell(row, column)
             If Not cel.IsCheckBox OrElse (sh.Protect AndAlso cel.Locked) Then Return
             cel.Value = Not Cell.ToBool(cel.Value)
-            RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(row, column))
+            RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(row))
         End Sub
 
         Protected Overrides Function IsInputKey(keyData As Keys) As Boolean

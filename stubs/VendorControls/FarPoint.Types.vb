@@ -173,12 +173,10 @@ Namespace FarPoint.Win.Spread
     ''' <summary>ButtonClicked: the check box cell that was toggled.</summary>
     Public Class EditorNotifyEventArgs
         Inherits EventArgs
-        Friend Sub New(row As Integer, column As Integer)
+        Friend Sub New(row As Integer)
             Me.Row = row
-            Me.Column = column
         End Sub
         Public ReadOnly Property Row As Integer
-        Public ReadOnly Property Column As Integer
     End Class
 
     ''' <summary>CellDoubleClick (its handlers read none of its members).</summary>
