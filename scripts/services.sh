@@ -16,7 +16,7 @@ start_postgres() {
 
 # A fresh database with the schema and the rows the program needs.
 load_db() {
-  pkill -f "$ROOT/build/sqlserver/SqlServer.dll" && sleep 0.5
+  pkill -f "SqlServer.dll $TDS_PORT " && sleep 0.5
   dropdb --force --if-exists "$DB_NAME" && createdb -E UTF8 -T template0 "$DB_NAME" &&
     psql -q -v ON_ERROR_STOP=1 -d "$DB_NAME" -f "$ROOT/db/schema.sql" -f "$ROOT/db/data.sql"
 }
@@ -24,7 +24,7 @@ load_db() {
 start_sqlserver() {
   (exec 3<>/dev/tcp/127.0.0.1/$TDS_PORT) 2>/dev/null && return 0
   dotnet build -v q -nologo -clp:ErrorsOnly -c Release -o "$ROOT/build/sqlserver" "$ROOT/stubs/SqlServer/SqlServer.vbproj" >/dev/null || return 1
-  nohup dotnet "$ROOT/build/sqlserver/SqlServer.dll" "$TDS_PORT" "Host=/var/run/postgresql;Database=$DB_NAME;Username=$(whoami)" \
+  nohup dotnet "$ROOT/build/sqlserver/SqlServer.dll" "$TDS_PORT" "Host=/var/run/postgresql;Database=$DB_NAME;Username=$(whoami);Pooling=false" \
     >"$ROOT/build/sqlserver.log" 2>&1 &
   for i in $(seq 60); do (exec 3<>/dev/tcp/127.0.0.1/$TDS_PORT) 2>/dev/null && return 0; sleep 0.5; done
   echo "SQL Server stand-in did not start: see build/sqlserver.log" >&2; return 1
