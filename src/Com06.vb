@@ -38,10 +38,10 @@ Public Module Com06
         Return PI_Ymd.Trim.Insert(6, "/").Insert(4, "/")
     End Function
 
-    ''' <summary>"yyyyMM99" を月末日の "yyyyMMdd" にする（その他の日付はそのまま、日付でない時は ""）</summary>
+    ''' <summary>"yyyyMM99" と月末を過ぎた日を月末日の "yyyyMMdd" にする（その他の日付はそのまま、日付でない時は ""）</summary>
     Public Function Com06_99toDD(ByVal PI_Ymd As String) As String
         Dim dtm As Date
-        If Not TryYmd(PI_Ymd, dtm) Then Return ""
+        If Not TryYmd(PI_Ymd, dtm) AndAlso Not (Len(Trim(PI_Ymd)) = 8 AndAlso TryYmd(Left(Trim(PI_Ymd), 6) & "99", dtm) AndAlso Val(Mid(Trim(PI_Ymd), 7)) > dtm.Day) Then Return ""
         Return dtm.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
     End Function
 

@@ -572,8 +572,8 @@ Partial Public Module FK01
 
     '顧客毎の端数設定を考慮した端数処理関数
     Public Function FK01_RoundDecimal(PI_Num As Double, PI_Place As Integer, PI_Kbn As FKDef.genmKngHsuFl) As Object
-        ' Any value other than Down or Up, including values not listed in the enum, rounds with
-        ' UpDown.
+        ' Any value other than Down, Up and the two-step kinds, including values not listed in the
+        ' enum, rounds with UpDown.
         Select Case PI_Kbn
             Case FKDef.genmKngHsuFl.Down
                 ' The Double is converted to Decimal before rounding. CDec throws
@@ -582,6 +582,8 @@ Partial Public Module FK01
                 Return COM07_RoundDecimal(CDec(PI_Num), PI_Place, Com07_RoundKbn.Down, False)
             Case FKDef.genmKngHsuFl.Up
                 Return COM07_RoundDecimal(CDec(PI_Num), PI_Place, Com07_RoundKbn.Up, False)
+            Case FKDef.genmKngHsuFl.Up_2dan, FKDef.genmKngHsuFl.UpDown_2dan
+                Return COM07_RoundDecimal(CDec(PI_Num), PI_Place, CType(PI_Kbn, Com07_RoundKbn), True)
             Case Else
                 Return COM07_RoundDecimal(CDec(PI_Num), PI_Place, Com07_RoundKbn.UpDown, False)
         End Select

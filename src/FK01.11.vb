@@ -513,15 +513,13 @@ STEP_EXIT:
             ' Single quotes are doubled because every value is placed inside a quoted SQL literal.
             strSQL.AppendLine("'" & Replace(gstrInpMan, "'", "''") & "', ")
             strSQL.AppendLine("'" & Replace(gstrInpManNm, "'", "''") & "', ")
-            strSQL.AppendLine("'伝票機能設定', ")
+            strSQL.AppendLine("'" & Replace(gstrPgNm, "'", "''") & "', ")
             strSQL.AppendLine("'" & Replace(PI_OpeKbn, "'", "''") & "', ")
             strSQL.AppendLine("'" & Replace(PI_Message, "'", "''") & "', ")
             strSQL.AppendLine("'" & Replace(gstrTanmatuName, "'", "''") & "', ")
             strSQL.AppendLine("'" & Replace(gstrComputerName, "'", "''") & "', ")
             strSQL.AppendLine("'" & Replace(gstrKaiCd, "'", "''") & "', ")
-            ' PG_ID and MENU_NM are fixed values, so all rows from this module carry the same
-            ' program and menu name whichever screen calls it.
-            strSQL.AppendLine("'C10', ")
+            strSQL.AppendLine("'" & Replace(gstrPgID, "'", "''") & "', ")
             strSQL.AppendLine("'" & Replace(gstrTanmatu, "'", "''") & "'")
             strSQL.AppendLine(") ")
 

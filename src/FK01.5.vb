@@ -395,7 +395,7 @@ Partial Public Module FK01
                     '月内指定(1~30の場合)
                 Else
                     ' A day count from 1 to 31 is written as two digits after the target year and
-                    ' month. This branch has no step-back loop.
+                    ' month. A day past the month's end is taken to its last day by Com06_99toDD below.
                     PO_KaisyuYmd = wTgtDate.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) _
                                              & Format(PI_KaisyuDay, "00")
                 End If
@@ -451,8 +451,9 @@ Partial Public Module FK01
                 Exit Try
             End If
 
-            ' Two forms are kept. wDate serves the weekday test, and wYmd serves the digit
-            ' comparisons on the day (positions 7-8) and on the month and day (positions 5-8).
+            ' Two forms are kept. wDate serves the weekday test; wYmd (month end as 99) and
+            ' wSimeYmd (the calendar day) serve the digit comparisons on the day (positions 7-8)
+            ' and on the month and day (positions 5-8).
             wSimeYmd = Com06_99toDD(PI_SimeYmd)
             wYmd = Com06_DDto99(PI_SimeYmd)
             wDate = Com06_ToDate(wSimeYmd, Com06.DATESTR_TYPE.YMD)
@@ -501,7 +502,7 @@ Partial Public Module FK01
                     For ii As Integer = 1 To 3
                         ' Slots 1 to 3 hold two-digit days. The first match wins, so a duplicate
                         ' day always takes the lower slot's code and name.
-                        If wYmd.Substring(6, 2) = PI_ChkArgs.SIME_YMD(ii) Then
+                        If wYmd.Substring(6, 2) = PI_ChkArgs.SIME_YMD(ii) OrElse wSimeYmd.Substring(6, 2) = PI_ChkArgs.SIME_YMD(ii) Then
                             PO_KaisyuCd = PI_ChkArgs.KAISYU_CD(ii)
                             PO_KaisyuNm = PI_ChkArgs.KAISYU_NM(ii)
                             wFlg = True
@@ -516,7 +517,7 @@ Partial Public Module FK01
             ' describes.
             If wFlg = False Then
                 For ii As Integer = 0 To 1
-                    If wYmd.Substring(4, 4) = PI_ChkArgs.KET_MD(ii) Then
+                    If wYmd.Substring(4, 4) = PI_ChkArgs.KET_MD(ii) OrElse wSimeYmd.Substring(4, 4) = PI_ChkArgs.KET_MD(ii) Then
                         PO_KaisyuCd = PI_ChkArgs.KET_KAISYU_CD(ii)
                         PO_KaisyuNm = PI_ChkArgs.KET_KAISYU_NM(ii)
                         wFlg = True

@@ -75,8 +75,14 @@ Public Class FK01DbTests
             Assert.Equal({"9999", "システム管理者", "伝票機能設定", "起動", "PC01", "PC01", "0001", "C10", "T001"},
                          t.Rows(0).ItemArray.Take(9).Select(Function(v) CStr(v)).ToArray())
             Assert.True(Math.Abs((CDate(t.Rows(0)("OPE_DATE")) - Now).TotalMinutes) < 5)
+            ' Another program of the suite writes its own ID and name.
+            gstrPgID = "D01" : gstrPgNm = "売上'入力"
+            FK01_WriteOpeLog("起動", detail & "D")
+            t = TestEnv.Query("SELECT MENU_NM, PG_ID FROM C16_OPERATION_LOG WHERE OPE_DETAIL = '" & detail & "D'")
+            Assert.Equal({"売上'入力", "D01"}, t.Rows(0).ItemArray.Select(Function(v) CStr(v)).ToArray())
         Finally
-            TestEnv.Exec("DELETE FROM C16_OPERATION_LOG WHERE OPE_DETAIL = '" & detail & "'")
+            gstrPgID = MDL_C10_Main.C_PG_ID : gstrPgNm = "伝票機能設定"
+            TestEnv.Exec("DELETE FROM C16_OPERATION_LOG WHERE OPE_DETAIL LIKE '" & detail & "%'")
         End Try
     End Sub
 

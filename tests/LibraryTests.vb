@@ -98,6 +98,8 @@ Public Class LibraryTests
         Assert.Equal("20240331", Sime("20240326", t, {"10", "20", "25"}, "0331"))  ' cut back to the year-end
         Assert.Equal("20240315", Sime("20240311", FKDef.genmSimeType.Syu, {"95", "", ""}))   ' Friday
         Assert.Equal("20240311", Sime("20240311", FKDef.genmSimeType.Tudo, {"10", "", ""}))
+        Assert.Equal("20250228", Sime("20250220", t, {"15", "30", ""}))            ' a day past the month's end: its last day
+        Assert.Equal("20250430", Sime("20250420", t, {"15", "31", ""}))
         Assert.Equal("err:        ", Sime("202403", t, {"10", "", ""}))
     End Sub
 
@@ -109,6 +111,7 @@ Public Class LibraryTests
         Assert.Equal("20170110", yotei("20161120", 2, 10))
         Assert.Equal("20170228", yotei("20170131", 1, 0))     ' the day stepped back into the month
         Assert.Equal("20161231", yotei("20161199", 1, 0))     ' month end in its 99 form
+        Assert.Equal("20250228", yotei("20250131", 1, 31))    ' a day past the month's end: its last day
         Assert.Equal("err:", yotei("2016x120", 1, 1))
     End Sub
 
@@ -122,6 +125,11 @@ Public Class LibraryTests
         Assert.Equal(0, FK01_CheckSimeYmd("20250331", a, cd, nm, msg)) : Assert.Equal("K2", cd) : Assert.Equal("振込", nm)
         Assert.Equal(0, FK01_CheckSimeYmd("20250315", a, cd, nm, msg)) : Assert.Equal("K1", cd)
         Assert.Equal(0, FK01_CheckSimeYmd("20250920", a, cd, nm, msg)) : Assert.Equal("KE", cd)
+        a.SIME_YMD(2) = "30"                                       ' a fixed day or year-end that is also the month's end
+        Assert.Equal(0, FK01_CheckSimeYmd("20250430", a, cd, nm, msg)) : Assert.Equal("K2", cd)
+        a.SIME_YMD(2) = "25" : a.KET_MD(0) = "0930"
+        Assert.Equal(0, FK01_CheckSimeYmd("20250930", a, cd, nm, msg)) : Assert.Equal("KE", cd)
+        a.SIME_YMD(2) = "99"
         Assert.Equal(-100, FK01_CheckSimeYmd("20250310", a, cd, nm, msg))
         Assert.StartsWith("請求(支払)締日は15日または月末日を指定してください。", msg)
         a.SIME_TYPE = FKDef.genmSimeType.Syu : a.SIME_YMD(1) = "92"
@@ -135,7 +143,8 @@ Public Class LibraryTests
         Assert.Equal(1.23D, CDec(FK01_RoundDecimal(1.239, 2, FKDef.genmKngHsuFl.Down)))
         Assert.Equal(1.24D, CDec(FK01_RoundDecimal(1.231, 2, FKDef.genmKngHsuFl.Up)))
         Assert.Equal(1.24D, CDec(FK01_RoundDecimal(1.235, 2, FKDef.genmKngHsuFl.UpDown)))
-        Assert.Equal(1.23D, CDec(FK01_RoundDecimal(1.231, 2, FKDef.genmKngHsuFl.Up_2dan)))   ' S11: the two-step flags round half-up
+        Assert.Equal(12.35D, CDec(FK01_RoundDecimal(12.341, 2, FKDef.genmKngHsuFl.Up_2dan)))
+        Assert.Equal(2D, CDec(FK01_RoundDecimal(1.45, 0, FKDef.genmKngHsuFl.UpDown_2dan)))   ' 1.45 -> 1.5 -> 2
     End Sub
 
     <Fact>
