@@ -624,11 +624,14 @@ Public Class Ctl_GcCdBox
                             Me.Text = Trim(.UNSOU_CD)
                         End If
                     End If
+                    If Not (m_RmLbl Is Nothing) Then
+                        m_RmLbl.Text = Trim(.UNSOU_NM)
+                    End If
                     If Not (m_Nm1Lbl Is Nothing) Then
                         m_Nm1Lbl.Text = Trim(.UNSOU_NM)
                     End If
-                    ' Only m_Nm1 is written for this master. m_Rm and m_Nm2 keep whatever the
-                    ' last lookup left in them.
+                    ' m_Rm and m_Nm1 both take the name, as in ShowSansyo; m_Nm2 is not written.
+                    m_Rm = Trim(.UNSOU_NM)
                     m_Nm1 = Trim(.UNSOU_NM)
                 End With
             Case CdBoxMstType.Soufu
@@ -1316,7 +1319,6 @@ Public Class Ctl_GcCdBox
                                 End If
                                 Me.Text = .UNSOU_CD
                                 ' m_Rm and m_Nm1 both take the name, and m_Nm2 is not written.
-                                ' CdCheck writes only m_Nm1 for this master.
                                 m_Rm = .UNSOU_NM
                                 m_Nm1 = .UNSOU_NM
                                 If Not (m_RmLbl Is Nothing) Then

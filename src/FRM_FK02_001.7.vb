@@ -333,7 +333,8 @@ Partial Public Class FRM_FK02_001
 
             Dim rtn As Integer = CInt(e.Result)
 
-            'フォーカスの設定
+            'フォーカスの設定（フォームを使用可にしてから）
+            Me.Enabled = True
             'スプレッドにデータがある
             If spdMain.ActiveSheet.Rows.Count > 0 Then
                 Me.ActiveControl = spdMain

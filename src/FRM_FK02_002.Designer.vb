@@ -149,7 +149,7 @@ Partial Class FRM_FK02_002
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "FRM_FK02_002"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "FRM_FK02_002"
         CType(Me.spdMain, System.ComponentModel.ISupportInitialize).EndInit()
         Me.spdMain_Sheet1.FilterBarHeaderStyle.Locked = False

@@ -35,7 +35,7 @@ Public Class CdBoxTests
     <InlineData(T.Sihsk, "S0001", "山田製作所", "株式会社山田製作所")>
     <InlineData(T.Nounyu, "N0001", "東京商事江東倉庫", "東京商事株式会社")>
     <InlineData(T.Chokuso, "C0001", "山田川口工場", "株式会社山田製作所")>
-    <InlineData(T.Unsou, "U0002", "", "みなと便")>
+    <InlineData(T.Unsou, "U0002", "みなと便", "みなと便")>
     <InlineData(T.Soufu, "F0001", "本社", "株式会社ミテリオ商事")>
     <InlineData(T.Hin, "H0002", "コピー用紙A4", "コピー用紙 A4 500枚")>
     <InlineData(T.Tekiyou, "0002", "", "端数調整")>
@@ -73,6 +73,7 @@ Public Class CdBoxTests
             Assert.Empty(TypeAndLeave(f, box, code))
             Assert.Equal(If(found, code, ""), box.Text)
             Assert.Equal(rm, lblRm.Text)
+            Assert.Equal(rm, box.m_Rm)
             Assert.Equal(nm1, lblNm.Text)
 
             Dim picked As String = Nothing

@@ -112,7 +112,13 @@ Public Class FK02LookupTests
 
     <Fact>
     Public Sub ListPickerShowsTheListSelectsTheCodeAndReturnsThePick()
-        Picks(Function() FK02_Search_Tanto("0002", True), "0002", OkClick, Function() gusrFK02_Tanto.TAN_RM, "佐藤")
+        Dim fromTopRight As Point = Nothing     ' the list opens at the screen's top right corner
+        Picks(Function() FK02_Search_Tanto("0002", True), "0002",
+              Sub(f)
+                  fromTopRight = New Point(Screen.AllScreens(0).WorkingArea.Width - f.Right, f.Top)
+                  OkClick(f)
+              End Sub, Function() gusrFK02_Tanto.TAN_RM, "佐藤")
+        Assert.Equal(Point.Empty, fromTopRight)
         Picks(Function() FK02_Search_Buka("B002", True), "B002", EnterKey, Function() gusrFK02_Buka.JIGYOU_CD, "02")
         Picks(Function() FK02_Search_Jigyou("02", True), "02", DoubleClick, Function() gusrFK02_Jigyou.JIGYOU_NM, "大阪営業所")
         Picks(Function() FK02_Search_Tiku("0002", True), "0002", OkClick, Function() gusrFK02_Tiku.BNR_NM, "関西")

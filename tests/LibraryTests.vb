@@ -229,6 +229,19 @@ Public Class LibraryTests
             fill(FK04_SetCombo_KazeiSir(False, msg, a), "課税仕入10%/101,課税仕入8%/102")
             fill(FK04_SetCombo_Koza(False, msg, a), "売上入金口座/0000001,支払口座/0000002")
             fill(FK04_SetCombo_Keisyo(False, msg, a), "様/001,御中/002,殿/003")
+            Using f As New Form With {.StartPosition = FormStartPosition.Manual, .Location = Point.Empty}
+                f.Controls.Add(a)
+                f.Show()
+                a.DroppedDown = True                                     ' the opened list draws the names below the chosen one
+                TestEnv.PumpUntil(Function() False, 1)
+                Using shot As New Bitmap(a.Width, a.ItemHeight * 3), g As Graphics = Graphics.FromImage(shot)
+                    g.CopyFromScreen(a.PointToScreen(New Point(0, a.Height)), Point.Empty, shot.Size)
+                    For row = 1 To 2
+                        Assert.True(Enumerable.Range(4, a.Width - 8).Any(Function(x) Enumerable.Range(row * a.ItemHeight + 2, a.ItemHeight - 4).Any(Function(y) shot.GetPixel(x, y).GetBrightness() < 0.3F)), "row " & row)
+                    Next
+                End Using
+                a.DroppedDown = False
+            End Using
             fill(FK04_SetCombo_NyukinGrp(False, msg, a), "A/A")
             Assert.Equal(-255, FK04_SetCombo_HinSyu(False, "X", msg, a))
             Assert.Equal("伝票分類の指定が間違っています", msg)

@@ -51,6 +51,12 @@ Friend Module DialogDriver
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(PI_Ctl, {New KeyEventArgs(PI_Key)})
     End Sub
 
+    ''' <summary>Types keys (X key names) as the user does, through the X server, and lets them run.</summary>
+    Public Sub XKeys(PI_Form As Form, PI_Keys As String)
+        Process.Start("xdotool", "key --delay 50 " & PI_Keys).WaitForExit()
+        TestEnv.PumpUntil(Function() Not PI_Form.Visible, 5)
+    End Sub
+
     ''' <summary>Double-clicks a grid row: the first click makes it active, the second raises CellDoubleClick.</summary>
     Public Sub DoubleClick(PI_Spd As FpSpread, PI_Row As Integer)
         Dim sh As SheetView = PI_Spd.ActiveSheet
@@ -331,9 +337,10 @@ Public Class SearchDialogTests
         End Try
     End Sub
 
-    ''' <summary>F1 searches with the top-N limit, F4 resets the office and searches all, F2 goes to the search box, Enter on the grid picks the active row.</summary>
+    ''' <summary>F1 searches with the top-N limit, F4 resets the office and searches all, F2 goes to the search box, Down and Enter typed after a search pick the grid's second row.</summary>
     <Fact>
     Public Sub FunctionKeys_F1LimitF4AllF2SearchBoxEnterPicks()
+        TestEnv.Init()
         Dim top As Integer = gunyMST_SEARCH_TOP
         gunyMST_SEARCH_TOP = 1
         Try
@@ -349,6 +356,8 @@ Public Class SearchDialogTests
                 Sub(f)
                     Assert.Equal({"T0001"}, DialogDriver.Codes(D(f).spdMain))
                     Assert.Equal("上位1件まで表示", D(f).lblSrsrchTop.Text)
+                    GetType(FRM_FK02_001).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Keys.F2})
+                    Assert.Same(D(f).txtAimai, f.ActiveControl)
                     DialogDriver.Key(f, Keys.F4)
                 End Sub,
                 Sub(f)
@@ -356,12 +365,8 @@ Public Class SearchDialogTests
                         Assert.Equal({"T0001", "T0002"}, DialogDriver.Codes(.spdMain))
                         Assert.Equal("", .lblSrsrchTop.Text)
                         Assert.Equal("", .cboJigyou.SelectedItem.Tag)
-                        GetType(FRM_FK02_001).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Keys.F2})
-                        Assert.Same(.txtAimai, f.ActiveControl)
-                        f.ActiveControl = .spdMain
-                        .spdMain.ActiveSheet.ActiveRowIndex = 1
                     End With
-                    DialogDriver.Key(f, Keys.Enter)
+                    DialogDriver.XKeys(f, "Down Return")     ' the keyboard is in the grid after the search
                 End Sub)
             Assert.Equal(0, rtn)
             Assert.Equal("T0002", gusrFK02_Toksk.TOKSK_CD)

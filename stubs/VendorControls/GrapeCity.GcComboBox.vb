@@ -17,6 +17,13 @@ Namespace GrapeCity.Win.Editors
             MyBase.New()
             DropDownStyle = ComboBoxStyle.DropDownList
             Items = New ListItemCollection(MyBase.Items)
+            ItemHeight = TextRenderer.MeasureText("あ", Font).Height
+        End Sub
+
+        ' 開いた一覧の行の高さを日本語の字の高さにする（Mono は英字で測り、収まらない日本語の行を描かない）
+        Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
+            MyBase.OnFontChanged(e)
+            ItemHeight = TextRenderer.MeasureText("あ", Font).Height
         End Sub
 
         Public Shadows ReadOnly Property Items As ListItemCollection
