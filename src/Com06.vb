@@ -41,7 +41,8 @@ Public Module Com06
     ''' <summary>"yyyyMM99" と月末を過ぎた日を月末日の "yyyyMMdd" にする（その他の日付はそのまま、日付でない時は ""）</summary>
     Public Function Com06_99toDD(ByVal PI_Ymd As String) As String
         Dim dtm As Date
-        If Not TryYmd(PI_Ymd, dtm) AndAlso Not (Len(Trim(PI_Ymd)) = 8 AndAlso TryYmd(Left(Trim(PI_Ymd), 6) & "99", dtm) AndAlso Val(Mid(Trim(PI_Ymd), 7)) > dtm.Day) Then Return ""
+        Dim strYmd As String = Trim(PI_Ymd)
+        If Not TryYmd(strYmd, dtm) AndAlso Not (strYmd.Length = 8 AndAlso TryYmd(Left(strYmd, 6) & "99", dtm) AndAlso Val(Mid(strYmd, 7)) > dtm.Day) Then Return ""
         Return dtm.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
     End Function
 
