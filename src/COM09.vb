@@ -96,12 +96,12 @@ Public Module Com09
                 ' A form that is larger than the area, or that starts before it, is pinned to the
                 ' area's edge instead of being centered. Top follows the same rule.
                 Left = r.Left
-            ElseIf r.Width < Left + PI_Form.Width Then
+            ElseIf r.Right < Left + PI_Form.Width Then
                 Left = r.Left + (r.Width - PI_Form.Width)
             End If
             If Top < r.Top OrElse r.Height < PI_Form.Height Then
                 Top = r.Top
-            ElseIf r.Height < Top + PI_Form.Height Then
+            ElseIf r.Bottom < Top + PI_Form.Height Then
                 Top = r.Top + (r.Height - PI_Form.Height)
             End If
 
