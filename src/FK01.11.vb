@@ -424,6 +424,8 @@ STEP_EXIT:
             ' keeps any earlier text in strErrMessage.
             If prcChild Is Nothing Then
                 strErrMessage = "プログラムの起動に失敗しました。" & vbCrLf & strErrMessage
+            Else
+                prcChild.Dispose()
             End If
 
 ' The label sits inside Try so every GoTo above still reaches Finally, which shows the message
@@ -539,10 +541,12 @@ STEP_EXIT:
         Try
             Dim strValue As String = ""
             ' A blank terminal code and blank PGID select the LOGSAVE_MONTH entry that is not tied
-            ' to a terminal or program. strErrMessage is not checked.
+            ' to a terminal or program. strErrMessage is checked before the value is used.
             FK01_GetUnyoInfoOne("", "", "LOGSAVE_MONTH", strValue, strErrMessage, "", "", "")
             ' If reading fails, PI_SaveLogM keeps the value the caller passed in.
-            PI_SaveLogM = strValue.Trim()
+            If strErrMessage = "" Then
+                PI_SaveLogM = strValue.Trim()
+            End If
         Catch ex As Exception
 
         End Try
