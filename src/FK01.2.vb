@@ -107,9 +107,7 @@ Partial Public Module FK01
                 gstrInpMan = ""
                 glngMainMenu_hWnd = 0
 
-                If lngParamCount >= 5 Then
-                    gstrTsutiDenpyo = ""
-                End If
+                gstrTsutiDenpyo = ""
 
                 gstrInpBuka = ""
                 gstrInpJigyou = ""
