@@ -892,8 +892,8 @@ Proc_End:
             PO_SaibanHou = CType(ds.Tables(0).Rows(0).Item("SAIBANHOU"), FKDef.genmSaibanHou)
             PO_DataNo = ds.Tables(0).Rows(0).Item("DATA_NO")
             PO_EiqNo = ds.Tables(0).Rows(0).Item("EIQ_NO")
-            PO_MinNo = ds.Tables(0).Rows(0).Item("MIN_NO")
-            PO_MaxNo = ds.Tables(0).Rows(0).Item("MAX_NO")
+            If Not IsDBNull(ds.Tables(0).Rows(0).Item("MIN_NO")) Then PO_MinNo = ds.Tables(0).Rows(0).Item("MIN_NO")
+            If Not IsDBNull(ds.Tables(0).Rows(0).Item("MAX_NO")) Then PO_MaxNo = ds.Tables(0).Rows(0).Item("MAX_NO")
 
             ' Set to Nothing after disposing so the Finally block does not dispose it again.
             ds.Dispose()
