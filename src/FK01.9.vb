@@ -78,6 +78,7 @@ Partial Public Module FK01
             gunyJYU_USE_DOJIHTU = genmKyokaKbn.Ari                    ' 受注時同時発注(0:不可／1:可)
             gunyURI_AUTO_SYUKKAKBN = genmKyokaKbn.Ari                 ' 売上 出荷区分自動設定(0:不可／1:可)
             gunyURI_HISSU_JYUNO = genmKyokaKbn.Nasi                   ' 売上 受注№必須入力(0:必須入力 しない／1:必須入力 する)
+            gunyURI_USE_JYUGENKA = genmKyokaKbn.Ari                   ' 売上 受注原価使用(0:不可／1:可)
             gunyURI_USE_DOJISIR = genmKyokaKbn.Ari                    ' 売上 同時仕入(0:不可／1:可)
             gunyHTU_HISSU_JYUNO = genmKyokaKbn.Nasi                   ' 発注 受注№必須入力(0:不可／1:可)
             gunySIR_HISSU_HTUNO = genmKyokaKbn.Nasi                   ' 仕入 発注№必須入力(0:不可／1:可)
@@ -95,6 +96,7 @@ Partial Public Module FK01
             gunyKAIKEI_SOFT = genmKaikeiSoft.Nasi
             gunySIWAKE_BMN = genmSiwakeBmn.Nasi
             gunyMIHARAI_OPTION = genmMiharaiOption.Nasi
+            gunyMOBILE_SYUKKA_OPTION = genmMobileSyukkaOption.Nasi
             gunyGAIKOKU_RIYO = genmKyokaKbn.Ari
             ' Keep this default equal to the empty-value fallback in the BUGYO_21_WAREKI_HOSEI
             ' case below.
@@ -281,9 +283,6 @@ Partial Public Module FK01
                                 Case "JYU_USE_DOJIHTU" : gunyJYU_USE_DOJIHTU = CType(strVal, genmKyokaKbn)
                                 Case "URI_AUTO_SYUKKAKBN" : gunyURI_AUTO_SYUKKAKBN = CType(strVal, genmKyokaKbn)
                                 Case "URI_HISSU_JYUNO" : gunyURI_HISSU_JYUNO = CType(strVal, genmKyokaKbn)
-                                ' This setting is not reset in the default block, so when no row
-                                ' carries the key it keeps whatever value it held before this
-                                ' call.
                                 Case "URI_USE_JYUGENKA" : gunyURI_USE_JYUGENKA = CType(strVal, genmKyokaKbn)
                                 Case "URI_USE_DOJISIR" : gunyURI_USE_DOJISIR = CType(strVal, genmKyokaKbn)
                                 Case "HTU_HISSU_JYUNO" : gunyHTU_HISSU_JYUNO = CType(strVal, genmKyokaKbn)
@@ -304,8 +303,6 @@ Partial Public Module FK01
                                 Case "KAIKEI_SOFT" : gunyKAIKEI_SOFT = CType(strVal, genmKaikeiSoft)
                                 Case "SIWAKE_BMN" : gunySIWAKE_BMN = CType(strVal, genmSiwakeBmn)
                                 Case "MIHARAI_OPTION" : gunyMIHARAI_OPTION = CType(strVal, genmMiharaiOption)
-                                ' Like URI_USE_JYUGENKA, this setting has no default above and
-                                ' keeps its earlier value when the key is absent.
                                 Case "MOBILE_SYUKKA_OPTION" : gunyMOBILE_SYUKKA_OPTION = CType(strVal, genmMobileSyukkaOption)
                                 Case "GAIKOKU_RIYO" : gunyGAIKOKU_RIYO = CType(strVal, genmKyokaKbn)
                                 Case "BUGYO_21_WAREKI_HOSEI"
@@ -384,10 +381,12 @@ Partial Public Module FK01
                                     End If
                                     ' The calc and item-master digit counts always copy the
                                     ' display count, because no key of their own is read. Their
-                                    ' format strings are not rebuilt here and keep "#,##0".
+                                    ' format strings copy the display format.
                                     gKetaTANKA_SYOSU_CALC = gKetaTANKA_SYOSU_DISP
+                                    gstrFmtTankaSyosuCalc = gstrFmtTankaSyosuDisp
 
                                     gKetaHINMST_TANKA_SYOSU_DISP = gKetaTANKA_SYOSU_DISP
+                                    gstrFmtHinMstTankaSyosuDisp = gstrFmtTankaSyosuDisp
 
                                 ' Same rules as TANKA_SYOSU_DISP. The display format is rebuilt
                                 ' only for a nonzero count, and the calc and item-master digit
@@ -398,7 +397,9 @@ Partial Public Module FK01
                                         gstrFmtSurSyosuDisp = "#,##0." & New String("0", CInt(strVal))
                                     End If
                                     gKetaSUR_SYOSU_CALC = gKetaSUR_SYOSU_DISP
+                                    gstrFmtSurSyosuCalc = gstrFmtSurSyosuDisp
                                     gKetaHINMST_SUR_SYOSU_DISP = gKetaSUR_SYOSU_DISP
+                                    gstrFmtHinMstSurSyosuDisp = gstrFmtSurSyosuDisp
 
                                 ' Same rules as TANKA_SYOSU_DISP, applied to the weight digits.
                                 Case "JUR_SYOSU_DISP"
@@ -407,8 +408,10 @@ Partial Public Module FK01
                                         gstrFmtJurSyosuDisp = "#,##0." & New String("0", CInt(strVal))
                                     End If
                                     gKetaJUR_SYOSU_CALC = gKetaJUR_SYOSU_DISP
+                                    gstrFmtJurSyosuCalc = gstrFmtJurSyosuDisp
 
                                     gKetaHINMST_JUR_SYOSU_DISP = gKetaJUR_SYOSU_DISP
+                                    gstrFmtHinMstJurSyosuDisp = gstrFmtJurSyosuDisp
 
                                 ' Same rules as TANKA_SYOSU_DISP, applied to the length digits.
                                 Case "NAGASA_SYOSU_DISP"
@@ -417,8 +420,10 @@ Partial Public Module FK01
                                         gstrFmtNagasaSyosuDisp = "#,##0." & New String("0", CInt(strVal))
                                     End If
                                     gKetaNAGASA_SYOSU_CALC = gKetaNAGASA_SYOSU_DISP
+                                    gstrFmtNagasaSyosuCalc = gstrFmtNagasaSyosuDisp
 
                                     gKetaHINMST_NAGASA_SYOSU_DISP = gKetaNAGASA_SYOSU_DISP
+                                    gstrFmtHinMstNagasaSyosuDisp = gstrFmtNagasaSyosuDisp
 
                                 Case "MAIL_PORT"
                                     ' Non-numeric or empty text gives port 0, the same as the

@@ -92,12 +92,15 @@ Public Class FK01DbTests
         Dim msg As String = ""
         gunyKESSAN_MD = "" : gunyMST_SEARCH_TOP = 0 : gstrHIN_BNR4 = "" : gKetaTANKA_SYOSU_DISP = 0
         gstrFmtTankaSyosuDisp = "" : gunyZEI_SANSYUTU = genmZeiSansyutu.Denpyo
+        gunyURI_USE_JYUGENKA = genmKyokaKbn.Nasi : gunyMOBILE_SYUKKA_OPTION = genmMobileSyukkaOption.Ari
         Assert.Equal(0, FK01_GetUnyoInfoComm(msg))
         Assert.Equal(("0399", "20250401", 100, 100), (gunyKESSAN_MD, gunyKAISI_YMD, gunyMST_SEARCH_TOP, gunyDEN_SEARCH_TOP))
         Assert.Equal((2, "#,##0.00"), (gKetaTANKA_SYOSU_DISP, gstrFmtTankaSyosuDisp))
+        Assert.Equal((2, "#,##0.00", "#,##0.00"), (gKetaTANKA_SYOSU_CALC, gstrFmtTankaSyosuCalc, gstrFmtHinMstTankaSyosuDisp))
         Assert.Equal(("規格・型番", "メーカー", "サイズ"), (gstrKIKAKU_TITLE, gstrHIN_BNR4, gstrHIN_BNR6))
         Assert.Equal(genmKyokaKbn.Ari, gunyGAIKOKU_RIYO)
-        Assert.Equal(genmZeiSansyutu.Gyou, gunyZEI_SANSYUTU)   ' no row: the default
+        Assert.Equal((genmZeiSansyutu.Gyou, genmKyokaKbn.Ari, genmMobileSyukkaOption.Nasi),
+                     (gunyZEI_SANSYUTU, gunyURI_USE_JYUGENKA, gunyMOBILE_SYUKKA_OPTION))   ' no row: the default
     End Sub
 
     <Fact>
