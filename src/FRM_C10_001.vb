@@ -896,12 +896,14 @@ Public Class FRM_C10_001
                         If Not int1 = PI_Row _
                             And no = .Cells(int1, enmCol.GrpNo).Text Then
                             ' An unchecked parent clears and locks its group. A checked parent
-                            ' only unlocks the group and leaves the values as they are.
+                            ' only unlocks the group, except items fixed after the start date,
+                            ' and leaves the values as they are.
                             If Not fg Then
                                 SpdComm.SetCellState(spdMain.ActiveSheet, int1, enmCol.UnyoVal, SpdComm.genmCellState.UnEditable_Skip)
                                 .Cells(int1, enmCol.UnyoVal).Value = "0"
                                 .Cells(int1, enmCol.UnyoVal).Locked = True
-                            Else
+                            ElseIf Not (gunyKAISI_YMD <= Now.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo) _
+                                    And .Cells(int1, enmCol.HenkoOk).Text = "False") Then
                                 SpdComm.SetCellState(spdMain.ActiveSheet, int1, enmCol.UnyoVal, SpdComm.genmCellState.Editable_NoSkip)
                                 .Cells(int1, enmCol.UnyoVal).Locked = False
                             End If

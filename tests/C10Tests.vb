@@ -167,6 +167,17 @@ Public Class C10Tests
     End Sub
 
     <Fact>
+    Public Sub A3_CheckedParentLeavesItsFixedChildLocked()
+        Const C_NOUKI As String = "UPDATE C15_UNYO SET BIKOU_2 = '{0}' WHERE KAISYA_CD = '0001' AND PG_ID = 'Kinou' AND UNYO_KEY = 'HTU_NOUKI'"
+        TestEnv.Exec(String.Format(C_NOUKI, "0-01"))
+        Try
+            Assert.Equal(C_HTU, Shown(Open()))
+        Finally
+            TestEnv.Exec(String.Format(C_NOUKI, ""))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A4_CheckAllAndClearAll()
         Dim f = Open()
         f.btnAllClear.PerformClick()
