@@ -147,6 +147,10 @@ Module MDL_C10_001
                                 strSql = strSql & " KAISYA_CD = '" & SqlEsc(FK01.gstrKaiCd) & "' "   '会社コード 
 
                                 ComErr = FK01.gcnnMain.RunSql(strSql, w_RowCnt)
+                                If ComErr <> Com01Def.Com01Err.Ok Then
+                                    PO_ErrMsg = "項目スキップの更新に失敗しました（項目コード[" & w_sCommon & "]）"
+                                    Exit Try
+                                End If
                             Next
                         End If
                     End If
