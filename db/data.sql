@@ -1,4 +1,4 @@
--- MiteRio test data: company 0001, staff 9999 (admin) / 0001 / 0002, per DB.md 4.6 and 5.3.
+-- MiteRio test data: company 0001, staff 9999 (admin) / 0001 / 0002.
 -- Fiscal years end in March (KESSAN_MD '0399'); C02.SETL_YMD and MON_SIMYMD_n use the
 -- yyyyMM99 month-end form, FROM_YMD/TO_YMD are real dates. Kana columns are half-width katakana.
 -- Columns not listed take their '' / 0 defaults.

@@ -1,4 +1,4 @@
--- MiteRio test database schema (PostgreSQL), from /work/shared/DB.md section 1.
+-- MiteRio test database schema (PostgreSQL).
 -- Columns the code compares with unquoted numbers or reads as Integer/Decimal are integer/numeric;
 -- every other column is varchar. Columns the code reads with CStr/CInt/CDec are NOT NULL with a
 -- '' or 0 default; TRK_YMD/MNT_YMD/OPE_DATE are timestamp (SQL Server: datetime).

@@ -906,7 +906,6 @@ Proc_End:
                         st.GetMethod.ReflectedType.ToString & vbCrLf & _
                         st.GetMethod.Name
         Finally
-            ' 2016/02/02 INSERT START TICKET:0000935
             ' メモリリークしてしまうため、DataSetのDisposeを行う
             Try
                 If ds IsNot Nothing Then
@@ -915,7 +914,6 @@ Proc_End:
             Catch ex As Exception
                 ' 何もしない
             End Try
-            ' 2016/02/02 INSERT END TICKET:0000935
         End Try
 
 Proc_End:
@@ -1032,7 +1030,6 @@ Proc_End:
                         st.GetMethod.ReflectedType.ToString & vbCrLf & _
                         st.GetMethod.Name
         Finally
-            ' 2016/02/02 INSERT START TICKET:0000935
             ' メモリリークしてしまうため、DataSetのDisposeを行う
             Try
                 If ds IsNot Nothing Then
@@ -1041,7 +1038,6 @@ Proc_End:
             Catch ex As Exception
                 ' 何もしない
             End Try
-            ' 2016/02/02 INSERT END TICKET:0000935
         End Try
 
 Proc_End:

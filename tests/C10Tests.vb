@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Imports System.Threading
 
 ''' <summary>
-''' A1-A8: program C10 伝票機能設定, through its own form as Main creates it, driven by its buttons, keys and
+''' Program C10 伝票機能設定, through its own form as Main creates it, driven by its buttons, keys and
 ''' grid clicks; results read back from the grid and the database.
 ''' </summary>
 Public Class C10Tests
@@ -99,7 +99,7 @@ Public Class C10Tests
     Private Const C_HTU As String = "発注承認を使用する=1|発注承認依頼をメールで通知する=0|明細ごとに納期を入力する=1LG|発注時に直送先を入力する=1"
 
     <Fact>
-    Public Sub A1_Main_RunsTheFormOnce_RefusesASecondAndEndsTheSession()
+    Public Sub Main_RunsTheFormOnce_RefusesASecondAndEndsTheSession()
         Dim jikko = Function() As Integer
                         Dim p = IO.Path.Combine(FK01.gstrMyLogDirNm, "Jikko_" & Now.ToString("yyyyMM") & ".log")
                         Return If(IO.File.Exists(p), IO.File.ReadAllLines(p).Count(Function(l) l.Contains("C10を終了します。端末ID:T001")), 0)
@@ -135,7 +135,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A2_Load_ShowsEachCategorySortedWithHiddenAndFixedRows()
+    Public Sub Load_ShowsEachCategorySortedWithHiddenAndFixedRows()
         Dim busy As Boolean
         Dim f = Open(Sub(frm) busy = frm.Ani_ProgressRev1.Visible AndAlso Not frm.Enabled)
         Assert.True(busy)
@@ -155,7 +155,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A3_ParentClearsAndLocksItsChild_FixedItemDoesNotChange()
+    Public Sub ParentClearsAndLocksItsChild_FixedItemDoesNotChange()
         Dim f = Open()
         ClickCheck(f, "発注承認を使用する")
         ClickCheck(f, "発注承認依頼をメールで通知する")
@@ -167,7 +167,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A3_CheckedParentLeavesItsFixedChildLocked()
+    Public Sub CheckedParentLeavesItsFixedChildLocked()
         Const C_NOUKI As String = "UPDATE C15_UNYO SET BIKOU_2 = '{0}' WHERE KAISYA_CD = '0001' AND PG_ID = 'Kinou' AND UNYO_KEY = 'HTU_NOUKI'"
         TestEnv.Exec(String.Format(C_NOUKI, "0-01"))
         Try
@@ -178,7 +178,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A4_CheckAllAndClearAll()
+    Public Sub CheckAllAndClearAll()
         Dim f = Open()
         f.btnAllClear.PerformClick()
         Assert.Equal("発注承認を使用する=0|発注承認依頼をメールで通知する=0LG|明細ごとに納期を入力する=1LG|発注時に直送先を入力する=0", Shown(f))
@@ -187,7 +187,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A5_F5_SavesChangedSettingsAndTheirItemsThenReloads()
+    Public Sub F5_SavesChangedSettingsAndTheirItemsThenReloads()
         Dim kept = Keep()
         Const C_ROW As String = "SELECT UNYO_VAL, CNTER, INPMAN, MNT_YMD " & C_KINOU & " AND UNYO_KEY = "
         Const C_ITEM As String = "SELECT SIYO_KBN, CNTER FROM C11_KOUMOKU WHERE KAISYA_CD = '0001' AND "
@@ -214,7 +214,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A5_SaveWithAMissingSettingRow_RollsEverythingBack()
+    Public Sub SaveWithAMissingSettingRow_RollsEverythingBack()
         Dim kept = Keep()
         Dim before = TestEnv.Query("SELECT UNYO_KEY, UNYO_VAL, CNTER " & C_KINOU & " ORDER BY UNYO_KEY")
         Dim f = Open()
@@ -251,7 +251,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A6_F6_AsksThenYesReloadsAndNoKeepsTheEdits()
+    Public Sub F6_AsksThenYesReloadsAndNoKeepsTheEdits()
         Dim f = Open()
         ClickCheck(f, "発注時に直送先を入力する")
         Dim edited = Shown(f)
@@ -264,7 +264,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A7_WindowSizeAndPosition_RestoredAndSavedOnClose()
+    Public Sub WindowSizeAndPosition_RestoredAndSavedOnClose()
         Dim ini = FK01.gstrMyPgIniFullPath
         For Each kv In {("WindowState", "0"), ("GamenWidth", "700"), ("GamenHeight", "520"), ("GamenTop", "10"), ("GamenLeft", "20")}
             Com05.Com05_IniSet(ini, "FRM_C10_001", kv.Item1, kv.Item2)
@@ -284,7 +284,7 @@ Public Class C10Tests
     End Sub
 
     <Fact>
-    Public Sub A8_FKeys_F5F6Usable_F7ToF11Not_F12Closes()
+    Public Sub FKeys_F5F6Usable_F7ToF11Not_F12Closes()
         Dim f = Open()
         Assert.Equal({"更新", "", "", "", "", "", "終了"}, {f.btnF5, f.btnF7, f.btnF8, f.btnF9, f.btnF10, f.btnF11, f.btnF12}.Select(Function(b) b.Text).ToArray())
         Assert.Equal({True, True, False, False, False, False, False, True}, {f.btnF5, f.btnF6, f.btnF7, f.btnF8, f.btnF9, f.btnF10, f.btnF11, f.btnF12}.Select(Function(b) b.Enabled).ToArray())

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports T = MiteRio.Ctl_GcCdBox.CdBoxMstType
 
-''' <summary>B22: the code box Ctl_GcCdBox on a form: code check on leave, search dialog, refused quote.</summary>
+''' <summary>The code box Ctl_GcCdBox on a form: code check on leave, search dialog, refused quote.</summary>
 Public Class CdBoxTests
 
     ' A shown form holding the box, its short-name and name labels, and a text box to move the focus to.
@@ -117,7 +117,7 @@ Public Class CdBoxTests
     End Sub
 
     ''' <summary>
-    ''' S15: a 部署 or 見積摘要 code found under another case (SQL Server's Japanese_CI_AS matches codes whatever
+    ''' A 部署 or 見積摘要 code found under another case (SQL Server's Japanese_CI_AS matches codes whatever
     ''' their case; the column gets a case-insensitive collation here) is replaced by the stored code, not the name.
     ''' </summary>
     <Theory>

@@ -1,4 +1,4 @@
-''' <summary>B13: rounding and tax (COM07).</summary>
+''' <summary>Rounding and tax (COM07).</summary>
 Public Class Com07Tests
     <Fact>
     Public Sub RoundDecimal_RoundsByKind()

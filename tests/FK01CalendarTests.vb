@@ -1,5 +1,5 @@
 ''' <summary>
-''' B10 fiscal calendar and B12 slip numbering, on the test data: March year-ends, C02 holding the years
+''' The fiscal calendar and slip numbering, on the test data: March year-ends, C02 holding the years
 ''' ending 202603, 202703 and 202803 (month ends stored as day 99).
 ''' </summary>
 Public Class FK01CalendarTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' B1-B8, B15: the FK01 session, log, settings, permission and program-register jobs, run through the
+''' The FK01 session, log, settings, permission and program-register jobs, run through the
 ''' program's own functions on the test database (company 0001, staff 9999, terminal T001, PC01).
 ''' </summary>
 Public Class FK01DbTests
@@ -115,7 +115,7 @@ Public Class FK01DbTests
             Assert.Equal(0, FK01_WriteUnyoInfo(u, msg))
             Dim list As New List(Of gtypUnyoInfo)
             Assert.Equal(0, FK01_GetUnyoInfo(pg, "", key, list, msg))
-            ' Each item keeps its own row's TAN_CD (S5).
+            ' Each item keeps its own row's TAN_CD.
             Assert.Equal({"|A|True|False|b1", "0001|U|True|True|"},
                          list.Select(Function(i) i.TAN_CD & "|" & i.UNYO_VAL & "|" & i.HENKO_OK & "|" & i.HYOJI_OK & "|" & i.BIKOU_1).ToArray())
             ' Update: omitted optional values reset HYOJI_OK and BIKOU_1; CNTER counts the update.

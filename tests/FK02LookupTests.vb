@@ -1,5 +1,5 @@
 ''' <summary>
-''' B18/B19 direct master look-ups (FK02_Search_* with ShowDisp = False) and B21 the list picker
+''' Direct master look-ups (FK02_Search_* with ShowDisp = False) and the list picker
 ''' FRM_FK02_002 reached through FK02_Search_* with ShowDisp = True.
 ''' </summary>
 Public Class FK02LookupTests
@@ -37,7 +37,7 @@ Public Class FK02LookupTests
                 Direct(Function(c) FK02_Search_Hin(c, False), "H0002", Function() gusrFK02_Hin.HIN_NM, "コピー用紙 A4 500枚")
                 Direct(Function(c) FK02_Search_Tekiyou(c, False), "0002", Function() gusrFK02_Tekiyou.TEKI_NM2, "値引")
                 Direct(Function(c) FK02_Search_Busyo(c, False), "0000002", Function() gusrFK02_Busyo.BNR_NM, "総務部")
-                ' S14: account type 1 is 普通, 2 is 当座 (FKDef.genmKozaSyu)
+                ' Account type 1 is 普通, 2 is 当座 (FKDef.genmKozaSyu)
                 Direct(Function(c) FK02_Search_Koza(c, False), "0000001", Function() gusrFK02_Koza.KOZA_SYU_NM, "普通")
                 Direct(Function(c) FK02_Search_Koza(c, False), "0000002", Function() gusrFK02_Koza.KOZA_SYU_NM, "当座")
             End Sub))
@@ -133,11 +133,11 @@ Public Class FK02LookupTests
     <Fact>
     Public Sub ListPickerWarehouseAndCurrencyPicksReturnTheWholeRecord()
         Dim rows As Integer, selected As String = Nothing
-        ' S18: the office code comes from the row, not from the caller's filter
+        ' The office code comes from the row, not from the caller's filter
         Assert.Equal(0, Pick(Function() FK02_Search_Souko("0002", True, FK02Siyokbn.SiyoAll, "01"), OkClick, rows, selected))
         Assert.Equal("0002", selected)
         Assert.Equal({"0002", "02", "0001", "0002", "1"}, {gusrFK02_Souko.SOUKO_CD, gusrFK02_Souko.JIGYOU_CD, gusrFK02_Souko.SOUKO_BNR_CD, gusrFK02_Souko.EIG_TNT_CD, gusrFK02_Souko.SOUKO_KBN})
-        ' S19: the rate of the month comes with the pick
+        ' The rate of the month comes with the pick
         Assert.Equal(0, Pick(Function() FK02_Search_Tuka("USD", True, "202612"), EnterKey, rows, selected))
         Assert.Equal("USD", selected)
         Assert.Equal(150.25D, gusrFK02_Tuka.RATE)

@@ -1,7 +1,7 @@
 ''' <summary>
-''' The library jobs other programs call: B7 menus and launch, B9 window to front, B11 closing and
-''' collection dates, B13 rounding by the customer's flag, B14 printers, B16 form placement and focus,
-''' B17 combo fillers.
+''' The library jobs other programs call: menus and launch, window to front, closing and
+''' collection dates, rounding by the customer's flag, printers, form placement and focus,
+''' combo fillers.
 ''' </summary>
 Public Class LibraryTests
     Public Sub New()

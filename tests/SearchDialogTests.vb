@@ -74,7 +74,7 @@ Friend Module DialogDriver
     End Function
 End Module
 
-''' <summary>B20: the master search dialog FRM_FK02_001, opened by the FK02 searches in dialog mode.</summary>
+''' <summary>The master search dialog FRM_FK02_001, opened by the FK02 searches in dialog mode.</summary>
 Public Class SearchDialogTests
 
     Private Shared Function D(f As Form) As FRM_FK02_001
@@ -120,7 +120,7 @@ Public Class SearchDialogTests
     ''' <summary>
     ''' Every mode: all rows in descending code order (F4), then a code search (始まる) in ascending order; a
     ''' double click on the code's row returns it into the mode's record. A second 直送先 row shows the sort
-    ''' direction (S16); the 支払先 grid keeps its own header after the search (S17).
+    ''' direction; the 支払先 grid keeps its own header after the search.
     ''' </summary>
     <Theory>
     <InlineData(FK02Mode.Toksk, "T0002", "得意先ｺｰﾄﾞ")>

@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft SQL Server, written for this project: a small TDS 7.4 front end over
 ' PostgreSQL (through Npgsql). It is not SQL Server's code. It answers what Mono's
-' System.Data.SqlClient sends (shared/TDS.md): PRELOGIN without TLS, LOGIN7, SQL batches,
+' System.Data.SqlClient sends (MS-TDS): PRELOGIN without TLS, LOGIN7, SQL batches,
 ' transaction-manager requests, attention and the reset bit. RPC (parameterized commands) is not
 ' supported. Each batch statement is rewritten by TSql (the few T-SQL forms the program uses) and run
 ' on PostgreSQL; result sets, row counts and errors go back as TDS tokens.

@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft SQL Server (TDS front end over PostgreSQL); not SQL Server's code.
 ' One Session per client connection: reads TDS messages, answers them, and runs the SQL on its own
-' Npgsql connection. Byte layouts follow shared/TDS.md.
+' Npgsql connection. Byte layouts follow the MS-TDS specification.
 
 Friend Class Session
 

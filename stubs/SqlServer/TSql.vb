@@ -1,5 +1,5 @@
 ' Stand-in for Microsoft SQL Server (TDS front end over PostgreSQL); not SQL Server's code.
-' Splits a batch into statements and rewrites only the T-SQL forms this program sends (DB.md §3);
+' Splits a batch into statements and rewrites only the T-SQL forms this program sends;
 ' everything else reaches PostgreSQL unchanged.
 
 Friend Module TSql
