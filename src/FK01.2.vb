@@ -113,7 +113,7 @@ Partial Public Module FK01
                 gstrInpJigyou = ""
             End If
 
-            If gstrInpMan = "9999" Then         '開発者なら
+            If gstrInpMan = GC_ADMIN_TAN_CD Then         '開発者なら
                 glngKyokaKbn = GC_KENGEN_MASK_ALL  'すべての権限
             Else
                 glngKyokaKbn = 0                                'すべての権限を外す
@@ -572,7 +572,7 @@ ErrorHandle:
 
         Try
             dtmOldYM = Now
-            dtmOldYM = dtmOldYM.AddMonths(-6)
+            dtmOldYM = dtmOldYM.AddMonths(-C_ERRLOG_KILL_MONTH)
             strOldYM = dtmOldYM.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
             strFname = Dir(gstrMyLogDirNm & "\" & PI_LogPrefix & "_??????.log") 'strPrefix_YYYYMM.Log の形式

@@ -89,7 +89,7 @@ Partial Public Module FK01
 
             '担当者コードが「9999」のユーザーはログインプログラムより許可されている機能の全てを実行可能とする
             '2003/06/25 START
-            If PI_TanCd = "9999" Then
+            If PI_TanCd = GC_ADMIN_TAN_CD Then
                 ' Staff code 9999 gets every flag bit and skips the permission master, so every
                 ' FK01_Kengen_CanXxx check passes.
                 PO_KyokaKbn = GC_KENGEN_MASK_ALL
@@ -228,25 +228,25 @@ Partial Public Module FK01
         If PO_KyokaVal = -1 Then
             PO_KyokaVal = glngKyokaKbn
         End If
-        Return ((PO_KyokaVal And 1) > 0)
+        Return ((PO_KyokaVal And GC_KENGEN_MASK_USE) > 0)
     End Function
     Public Function FK01_Kengen_CanExecute(Optional ByVal PO_KyokaVal As Integer = -1) As Boolean
         If PO_KyokaVal = -1 Then
             PO_KyokaVal = glngKyokaKbn
         End If
-        Return ((PO_KyokaVal And 2) > 0)
+        Return ((PO_KyokaVal And GC_KENGEN_MASK_EXECUTE) > 0)
     End Function
     Public Function FK01_Kengen_CanAdd(Optional ByVal PO_KyokaVal As Integer = -1) As Boolean
         If PO_KyokaVal = -1 Then
             PO_KyokaVal = glngKyokaKbn
         End If
-        Return ((PO_KyokaVal And 4) > 0)
+        Return ((PO_KyokaVal And GC_KENGEN_MASK_ADD) > 0)
     End Function
     Public Function FK01_Kengen_CanEdit(Optional ByVal PO_KyokaVal As Integer = -1) As Boolean
         If PO_KyokaVal = -1 Then
             PO_KyokaVal = glngKyokaKbn
         End If
-        Return ((PO_KyokaVal And 8) > 0)
+        Return ((PO_KyokaVal And GC_KENGEN_MASK_EDIT) > 0)
     End Function
     Public Function FK01_Kengen_CanDelete(Optional ByVal PO_KyokaVal As Integer = -1) As Boolean
         If PO_KyokaVal = -1 Then
