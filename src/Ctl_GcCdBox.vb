@@ -1091,7 +1091,7 @@ Public Class Ctl_GcCdBox
                 '事業コードをグローバル変数でもっているのは、批次入力だけで、
                 'すでに拡張キーボードが入っているが事業コード変更に対応していない
                 '暫定対応
-                If FK01.gunyKNSK_INIT_JIGYOU = 0 Then
+                If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.Nasi Then
                     JigyouCd = ""
                 Else
                     JigyouCd = FK01.gstrInpJigyou

@@ -61,7 +61,7 @@ Partial Public Module FK02
             wstrSQL &= " TK.TOKSK_CD = SK.SOUSAI_TOKSK_CD AND TK.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             wstrSQL &= "WHERE"
             ' OYA_FL = 1 is applied in both modes.
-            wstrSQL &= " SK.OYA_FL = " & 1 & " AND"
+            wstrSQL &= " SK.OYA_FL = " & FKDef.genmOyaFl.Oya & " AND"
             If PI_ShowDisp = False Then
                 ' Single quotes are doubled because the code is spliced into the SQL text. The
                 ' same is done for the company code.
@@ -74,7 +74,7 @@ Partial Public Module FK02
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
                 wstrSQL &= " SK.SIYO_KBN = 0" & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                wstrSQL &= " (SK.SIYO_KBN = " & 1 & " OR SK.SIYO_KBN = " & 2 & ") AND"
+                wstrSQL &= " (SK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " OR SK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoTeisi & ") AND"
             End If
 
             ' Every condition above ends in AND, so the company test must stay last to close the
@@ -112,11 +112,11 @@ Partial Public Module FK02
                 If PI_GaikokuCheckOn <> 0 Then
                     wstrFutansha = ""
                     If (PI_GaikokuCheckOn And 2) > 0 Then
-                        wstrFutansha = " SK.GAIKOKU_FL = " & 1
+                        wstrFutansha = " SK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Ari
                     End If
                     If (PI_GaikokuCheckOn And 1) > 0 Then
                         If wstrFutansha <> "" Then wstrFutansha &= " OR "
-                        wstrFutansha &= " SK.GAIKOKU_FL = " & 0
+                        wstrFutansha &= " SK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Nashi
                     End If
                     ' This is appended after the company test, so it must begin with AND.
                     wstrSQL &= " AND (" & wstrFutansha & ") "

@@ -479,14 +479,14 @@ Partial Public Module FK02
                 ' gusrFK02_Hin.
                 If PI_TaisyoCheckOn <> 0 Then
                     strTYPE = ""
-                    If (PI_TaisyoCheckOn And 1) > 0 Then strTYPE = " HN.KOUSEI_FL = " & 0
+                    If (PI_TaisyoCheckOn And 1) > 0 Then strTYPE = " HN.KOUSEI_FL = " & FKDef.genmKouseiFl.Nasi
                     If (PI_TaisyoCheckOn And 2) > 0 Then
                         If strTYPE <> "" Then strTYPE = strTYPE & " OR "
-                        strTYPE = strTYPE & " HN.KOUSEI_FL = " & 1
+                        strTYPE = strTYPE & " HN.KOUSEI_FL = " & FKDef.genmKouseiFl.KanseiHin
                     End If
                     If (PI_TaisyoCheckOn And 4) > 0 Then
                         If strTYPE <> "" Then strTYPE = strTYPE & " OR "
-                        strTYPE = strTYPE & " HN.KOUSEI_FL = " & 2
+                        strTYPE = strTYPE & " HN.KOUSEI_FL = " & FKDef.genmKouseiFl.SetHin
                     End If
                     ' The company condition ends the WHERE with no trailing AND, so this part adds
                     ' its own leading AND.

@@ -156,7 +156,7 @@ Partial Public Module FK02
                 strSQL &= " TK.SIYO_KBN = 0 AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
                 '使用区分が0(使用停止)以外を取得する
-                strSQL &= " (TK.SIYO_KBN = " & 1 & " OR TK.SIYO_KBN = " & 2 & ") AND"
+                strSQL &= " (TK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " OR TK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoTeisi & ") AND"
             End If
 
             ' This clause always comes last and has no trailing AND, so each clause before it must
@@ -203,7 +203,7 @@ Partial Public Module FK02
                         ' mode the flags go to the dialog through the record fields instead.
                         ' CheckOn 3 gives "( TK.GAIKOKU_FL = 1 OR  TK.GAIKOKU_FL = 0)", 2 keeps
                         ' only foreign rows and 1 keeps only domestic rows.
-                        strGaikokuFl = " TK.GAIKOKU_FL = " & 1
+                        strGaikokuFl = " TK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Ari
                     End If
 
                     If (PI_GaikokuCheckOn And 1) > 0 Then
@@ -212,7 +212,7 @@ Partial Public Module FK02
                             strGaikokuFl &= " OR "
                         End If
 
-                        strGaikokuFl &= " TK.GAIKOKU_FL = " & 0
+                        strGaikokuFl &= " TK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Nashi
                     End If
 
                     '国内外フラグをSQLに反映
@@ -351,7 +351,7 @@ Partial Public Module FK02
 
             ' Only rows flagged OYA_FL = 1 are billing customers. Both the list and the direct
             ' read are limited to them.
-            strSQL &= " TK.OYA_FL = " & 1 & " AND"
+            strSQL &= " TK.OYA_FL = " & FKDef.genmOyaFl.Oya & " AND"
 
             If Not PI_ShowDisp Then
                 strSQL &= " TK.TOKSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND"
@@ -366,7 +366,7 @@ Partial Public Module FK02
                 strSQL &= " TK.SIYO_KBN = 0 AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
                 '使用区分が0(使用停止)以外を取得する
-                strSQL &= " (TK.SIYO_KBN = " & 1 & " OR TK.SIYO_KBN = " & 2 & ") AND"
+                strSQL &= " (TK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " OR TK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoTeisi & ") AND"
             End If
 
             strSQL &= " TK.KAISYA_CD = '" & gstrKaiCd & "' "
@@ -403,7 +403,7 @@ Partial Public Module FK02
                     Dim strGaikokuFl As String = ""
                     '外国得意先チェック
                     If (PI_GaikokuCheckOn And 2) > 0 Then
-                        strGaikokuFl = " TK.GAIKOKU_FL = " & 1
+                        strGaikokuFl = " TK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Ari
                     End If
 
                     If (PI_GaikokuCheckOn And 1) > 0 Then
@@ -412,7 +412,7 @@ Partial Public Module FK02
                             strGaikokuFl &= " OR "
                         End If
 
-                        strGaikokuFl &= " TK.GAIKOKU_FL = " & 0
+                        strGaikokuFl &= " TK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Nashi
                     End If
 
                     '国内外フラグをSQLに反映
@@ -630,7 +630,7 @@ Partial Public Module FK02
                 strSQL &= " SK.SIYO_KBN = 0 AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
                 '使用区分が0(使用停止)以外を取得する
-                strSQL &= " (SK.SIYO_KBN = " & 1 & " OR SK.SIYO_KBN = " & 2 & ") AND"
+                strSQL &= " (SK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " OR SK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoTeisi & ") AND"
             End If
 
             ' This is the last clause, with no trailing AND, and every earlier clause ends in AND.
@@ -671,7 +671,7 @@ Partial Public Module FK02
                     If (PI_GaikokuCheckOn And 2) > 0 Then
                         ' CheckOn 3 keeps foreign and domestic suppliers, 2 keeps only foreign
                         ' ones and 1 keeps only domestic ones.
-                        strGaikokuFl = " SK.GAIKOKU_FL = " & 1
+                        strGaikokuFl = " SK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Ari
                     End If
 
                     If (PI_GaikokuCheckOn And 1) > 0 Then
@@ -680,7 +680,7 @@ Partial Public Module FK02
                             strGaikokuFl &= " OR "
                         End If
 
-                        strGaikokuFl &= " SK.GAIKOKU_FL = " & 0
+                        strGaikokuFl &= " SK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Nashi
                     End If
 
                     '国内外フラグをSQLに反映

@@ -175,7 +175,7 @@ Partial Public Class FRM_FK02_001
 					lblBassui1_Rm.Visible = False
 					' When the foreign flag is unused, the filter is hidden and both boxes are
 					' checked, which FormClosing then saves as "0".
-					If gunyGAIKOKU_RIYO = 0 Then
+					If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Nasi Then
 						lblGaikoku.Visible = False
 						pnlGaikoku.Visible = False
 						chkGaikoku_No.Checked = True
@@ -205,7 +205,7 @@ Partial Public Class FRM_FK02_001
 					lblBassui1.Visible = False
 					txtBassui1_Cd.Visible = False
 					lblBassui1_Rm.Visible = False
-					If gunyGAIKOKU_RIYO = 0 Then
+					If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Nasi Then
 						lblGaikoku.Visible = False
 						pnlGaikoku.Visible = False
 						chkGaikoku_No.Checked = True
@@ -231,7 +231,7 @@ Partial Public Class FRM_FK02_001
 					lblBassui1.Visible = False
 					txtBassui1_Cd.Visible = False
 					lblBassui1_Rm.Visible = False
-					If gunyGAIKOKU_RIYO = 0 Then
+					If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Nasi Then
 						lblGaikoku.Visible = False
 						pnlGaikoku.Visible = False
 						chkGaikoku_No.Checked = True
@@ -256,7 +256,7 @@ Partial Public Class FRM_FK02_001
 					lblBassui1.Visible = False
 					txtBassui1_Cd.Visible = False
 					lblBassui1_Rm.Visible = False
-					If gunyGAIKOKU_RIYO = 0 Then
+					If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Nasi Then
 						lblGaikoku.Visible = False
 						pnlGaikoku.Visible = False
 						chkGaikoku_No.Checked = True
@@ -384,7 +384,7 @@ Partial Public Class FRM_FK02_001
 					lblHinBnrNm5.Visible = True
 					txtHinBnrCd6.Visible = True
 					lblHinBnrNm6.Visible = True
-					If gunyGAIKOKU_RIYO = 0 Then
+					If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Nasi Then
 						lblTitleTuka.Visible = False
 						lblTuka.Visible = False
 						lblTuka.Text = ""

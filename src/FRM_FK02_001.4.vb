@@ -220,10 +220,10 @@ Partial Public Class FRM_FK02_001
                 '処理無し
             ElseIf chkGaikoku_No.Checked Then
                 ' Only domestic records (GAIKOKU_FL = 0) are kept.
-                wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = " & CStr(0) & ") "
+                wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Nashi & ") "
             ElseIf chkGaikoku_Yes.Checked Then
                 ' Only foreign records (GAIKOKU_FL = 1) are kept.
-                wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = " & CStr(1) & ") "
+                wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Ari & ") "
             Else
                 '両方を除外しようとしている場合は有り得ない条件をセット
                 wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = -1) "
@@ -347,9 +347,9 @@ Partial Public Class FRM_FK02_001
                 'すべて検索
                 '処理無し
             ElseIf chkGaikoku_No.Checked Then
-                wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = " & CStr(0) & ") "
+                wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Nashi & ") "
             ElseIf chkGaikoku_Yes.Checked Then
-                wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = " & CStr(1) & ") "
+                wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Ari & ") "
             Else
                 '両方を除外しようとしている場合は有り得ない条件をセット
                 wstrKen = wstrKen & " AND (TK.GAIKOKU_FL = -1) "

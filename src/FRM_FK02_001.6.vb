@@ -78,9 +78,9 @@ Partial Public Class FRM_FK02_001
                      (Me.chkKousei_Set.Checked = True))) Then
 
                 Dim lst As New List(Of String)
-                If (Me.chkKousei_Nasi.Checked = True) Then lst.Add(" HN.KOUSEI_FL = " & 0 & " ")
-                If (Me.chkKousei_Kansei.Checked = True) Then lst.Add(" HN.KOUSEI_FL = " & 1 & " ")
-                If (Me.chkKousei_Set.Checked = True) Then lst.Add(" HN.KOUSEI_FL = " & 2 & " ")
+                If (Me.chkKousei_Nasi.Checked = True) Then lst.Add(" HN.KOUSEI_FL = " & FKDef.genmKouseiFl.Nasi & " ")
+                If (Me.chkKousei_Kansei.Checked = True) Then lst.Add(" HN.KOUSEI_FL = " & FKDef.genmKouseiFl.KanseiHin & " ")
+                If (Me.chkKousei_Set.Checked = True) Then lst.Add(" HN.KOUSEI_FL = " & FKDef.genmKouseiFl.SetHin & " ")
 
                 If (lst.Count = 1) Then
                     strWhere_bassui &= " AND (" & lst(0) & ")"
