@@ -73,19 +73,19 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "得意先ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "カナ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(2)
                 .Label = "名称１"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(3)
                 .Label = "名称２"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -105,19 +105,19 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "請求先ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "カナ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(2)
                 .Label = "名称１"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(3)
                 .Label = "名称２"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -137,19 +137,19 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "仕入先ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "カナ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(2)
                 .Label = "名称１"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(3)
                 .Label = "名称２"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -169,19 +169,19 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "支払先ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "カナ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(2)
                 .Label = "名称１"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(3)
                 .Label = "名称２"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -203,23 +203,23 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "納入先ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "名称１"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(2)
                 .Label = "名称２"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(3)
                 .Label = "得意先ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(4)
                 .Label = "得意先略名"
-                .Width = 150
+                .Width = C_RM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -241,23 +241,23 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "直送先ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "名称１"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(2)
                 .Label = "名称２"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(3)
                 .Label = "仕入先ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(4)
                 .Label = "仕入先略名"
-                .Width = 150
+                .Width = C_RM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -277,11 +277,11 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "運送会社ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "名称"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -301,15 +301,15 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "送付元ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "名称１"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(2)
                 .Label = "名称２"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -329,20 +329,20 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "商品ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "カナ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(2)
                 .Label = "品名"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(3)
                 ' The header text comes from gstrKIKAKU_TITLE and is not fixed here.
                 .Label = gstrKIKAKU_TITLE
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -362,15 +362,15 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "摘要ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "摘要名１"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(2)
                 .Label = "摘要名２"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -392,19 +392,19 @@ STP_END:
                 .Label = "口座ｺｰﾄﾞ"
                 ' The bank account layout uses its own widths: 80 for the code, 70 for the type,
                 ' and 290 for the account and kana holder name.
-                .Width = 80
+                .Width = C_CD4_WIDTH
             End With
             With .Columns(1)
                 .Label = "取引口座"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             With .Columns(2)
                 .Label = "口座種別"
-                .Width = 70
+                .Width = C_OTHER_WIDTH
             End With
             With .Columns(3)
                 .Label = "カナ名義"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -424,11 +424,11 @@ STP_END:
             End If
             With .Columns(0)
                 .Label = "部署ｺｰﾄﾞ"
-                .Width = 110
+                .Width = C_CD14_WIDTH
             End With
             With .Columns(1)
                 .Label = "部署名"
-                .Width = 290
+                .Width = C_NM_WIDTH
             End With
             '配置・書式設定
             If .RowCount > 0 Then .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT

@@ -469,7 +469,7 @@ Partial Class FRM_FK02_001
         'chkKousei_Kansei
         '
         Me.chkKousei_Kansei.AutoSize = True
-        Me.chkKousei_Kansei.Location = New System.Drawing.Point(C_CD4_WIDTH, 2)
+        Me.chkKousei_Kansei.Location = New System.Drawing.Point(80, 2)
         Me.chkKousei_Kansei.Name = "chkKousei_Kansei"
         Me.chkKousei_Kansei.Size = New System.Drawing.Size(68, 17)
         Me.chkKousei_Kansei.TabIndex = 1
@@ -549,7 +549,7 @@ Partial Class FRM_FK02_001
         Me.chkSiborikomi.AutoSize = True
         Me.chkSiborikomi.Location = New System.Drawing.Point(660, 16)
         Me.chkSiborikomi.Name = "chkSiborikomi"
-        Me.chkSiborikomi.Size = New System.Drawing.Size(C_CD14_WIDTH, 17)
+        Me.chkSiborikomi.Size = New System.Drawing.Size(110, 17)
         Me.chkSiborikomi.TabIndex = 18
         Me.chkSiborikomi.Text = "絞り込み検索"
         Me.ToolTip1.SetToolTip(Me.chkSiborikomi, "チェックONにすると検索結果からさらに絞り込み検索ができます")
@@ -711,7 +711,7 @@ Partial Class FRM_FK02_001
         Me.cboJigyou.Name = "cboJigyou"
         Me.cboJigyou.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
         Me.GcShortcut1.SetShortcuts(Me.cboJigyou, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Space}, New Object() {Me.cboJigyou}, New String() {"SwitchDropDown"}))
-        Me.cboJigyou.Size = New System.Drawing.Size(C_CD14_WIDTH, 19)
+        Me.cboJigyou.Size = New System.Drawing.Size(110, 19)
         Me.cboJigyou.TabIndex = 0
         Me.ToolTip1.SetToolTip(Me.cboJigyou, "指定するとマスタに設定している事業所で絞り込んで検索できます")
         '
@@ -1396,7 +1396,7 @@ Partial Class FRM_FK02_001
         'chkGaikoku_Yes
         '
         Me.chkGaikoku_Yes.AutoSize = True
-        Me.chkGaikoku_Yes.Location = New System.Drawing.Point(C_CD4_WIDTH, 2)
+        Me.chkGaikoku_Yes.Location = New System.Drawing.Point(80, 2)
         Me.chkGaikoku_Yes.Name = "chkGaikoku_Yes"
         Me.chkGaikoku_Yes.Size = New System.Drawing.Size(54, 17)
         Me.chkGaikoku_Yes.TabIndex = 1
@@ -1522,7 +1522,7 @@ Partial Class FRM_FK02_001
         Me.Panel2.Controls.Add(Me.btnAlphaG)
         Me.Panel2.Location = New System.Drawing.Point(6, 111)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(589, C_CD14_WIDTH)
+        Me.Panel2.Size = New System.Drawing.Size(589, 110)
         Me.Panel2.TabIndex = 13
         '
         'Panel3
