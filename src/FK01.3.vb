@@ -517,7 +517,7 @@ Partial Public Module FK01
                     PO_SimeYmd = Com06.Com06_ToDate(strYmd, Com06.DATESTR_TYPE.SLASH_YMD).AddDays(lngYoubi).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                 Case FKDef.genmSimeType.Tudo
                     '都度
-                    PO_SimeYmd = CType(PI_DenYmd, String)
+                    PO_SimeYmd = PI_DenYmd
                 Case Else
                     '固定締　
                     lngIdx = 0

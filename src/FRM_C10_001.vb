@@ -844,7 +844,7 @@ Public Class FRM_C10_001
                     '----------------------------------------------
                     '   行ヘッダーのNo再設定
                     '----------------------------------------------
-                    Dim int2 As Integer = int2
+                    Dim int2 As Integer = 0
                     ' Only visible rows are numbered, so hidden items leave no gaps. If rows 0 to
                     ' 3 exist and row 1 is hidden, the visible headers read 1, 2, 3.
                     For int1 = 0 To .Rows.Count - 1

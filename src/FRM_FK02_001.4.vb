@@ -53,8 +53,7 @@ Partial Public Class FRM_FK02_001
                     FK02.gusrFK02_Nounyu.FAXNO = Trim(wRow.Item("FAXNO"))
                     FK02.gusrFK02_Nounyu.JIGYOU_CD = Trim(wRow.Item("JIGYOU_CD"))
                     FK02.gusrFK02_Nounyu.GOTANTOU = Trim(wRow.Item("GOTANTOU"))
-                    ' SIYO_KBN goes through a string to an integer before it is cast to the enum.
-                    FK02.gusrFK02_Nounyu.SIYO_KBN = CType(CInt(CStr(wRow.Item("SIYO_KBN"))), FKDef.genmSiyoKbn)
+                    FK02.gusrFK02_Nounyu.SIYO_KBN = CType(wRow.Item("SIYO_KBN"), FKDef.genmSiyoKbn)
                 Case FK02.FK02Mode.Chokuso
                     FK02.gusrFK02_Chokuso.CHOKUSO_CD = Trim(wRow.Item("CHOKUSO_CD"))
                     FK02.gusrFK02_Chokuso.CHOKUSO_NM1 = Trim(wRow.Item("CHOKUSO_NM1"))
@@ -69,7 +68,7 @@ Partial Public Class FRM_FK02_001
                     FK02.gusrFK02_Chokuso.TELNO = Trim(wRow.Item("TELNO"))
                     FK02.gusrFK02_Chokuso.FAXNO = Trim(wRow.Item("FAXNO"))
                     FK02.gusrFK02_Chokuso.JIGYOU_CD = Trim(wRow.Item("JIGYOU_CD"))
-                    FK02.gusrFK02_Chokuso.SIYO_KBN = CType(CInt(CStr(wRow.Item("SIYO_KBN"))), FKDef.genmSiyoKbn)
+                    FK02.gusrFK02_Chokuso.SIYO_KBN = CType(wRow.Item("SIYO_KBN"), FKDef.genmSiyoKbn)
                 Case FK02.FK02Mode.Unsou
                     FK02.gusrFK02_Unsou.UNSOU_CD = Trim(wRow.Item("UNSOU_CD"))
                     FK02.gusrFK02_Unsou.UNSOU_NM = Trim(wRow.Item("UNSOU_NM"))

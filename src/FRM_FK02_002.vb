@@ -408,7 +408,7 @@ Public Class FRM_FK02_002
                     gusrFK02_Souko.SOUKO_BNR_CD = Trim(dr("SOUKO_BNR_CD"))
                     gusrFK02_Souko.EIG_TNT_CD = Trim(dr("EIG_TNT_CD"))
                     gusrFK02_Souko.SOUKO_KBN = Trim(dr("SOUKO_KBN"))
-                    gusrFK02_Souko.SIYO_KBN = CStr(dr("SIYO_KBN"))
+                    gusrFK02_Souko.SIYO_KBN = CType(dr("SIYO_KBN"), FKDef.genmSiyoKbn)
                 Case FK02Mode.Tiku
                     gusrFK02_Tiku.BNR_CD = Trim(dr("BNR_CD"))
                     gusrFK02_Tiku.BNR_NM = Trim(dr("BNR_NM"))
