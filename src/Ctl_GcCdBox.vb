@@ -273,14 +273,14 @@ Public Class Ctl_GcCdBox
 
     ''' <summary>
     ''' SideButtons is emptied first, so the box ends up with only the one drop-down button
-    ''' added in initializeCollections.
+    ''' added in initializeCdBox.
     ''' </summary>
     Public Sub New()
 
         MyBase.New
 
         Me.SideButtons.Clear()
-        Call initializeCollections()
+        Call initializeCdBox()
 
     End Sub
 
@@ -288,7 +288,7 @@ Public Class Ctl_GcCdBox
     Public Sub New(ByVal container As System.ComponentModel.IContainer)
         MyBase.New()
 
-        Call initializeCollections()
+        Call initializeCdBox()
 
     End Sub
 
@@ -296,7 +296,7 @@ Public Class Ctl_GcCdBox
     ''' Shared setup for both constructors: colours, default master, editor settings and the
     ''' side button.
     ''' </summary>
-    Private Sub initializeCollections()
+    Private Sub initializeCdBox()
         '色の設定をマスターより取得
         m_fucusForeColor = CtlDef.fucusForeColor
         m_fucusBackColor = CtlDef.fucusBackColor
@@ -1827,7 +1827,7 @@ Public Class Ctl_GcCdBox
         If Me.ReadOnly = True Then
             For i = 0 To Me.SideButtons.Count - 1
                 ' The loop covers every side button, not only the one added in
-                ' initializeCollections.
+                ' initializeCdBox.
                 Me.SideButtons(i).Enabled = False
             Next
             Me.ForeColor = m_lockedForeColor
@@ -1856,7 +1856,7 @@ Public Class Ctl_GcCdBox
         If Me.ReadOnly = False Then
             If m_NeedValidCheck Then
                 ' VB's = treats Nothing and "" as equal. Suppose m_PreVal is still Nothing
-                ' because orgTargetMaster was never set and only initializeCollections ran.
+                ' because orgTargetMaster was never set and only initializeCdBox ran.
                 ' Then leaving an empty box skips CdCheck, and the labels and m_Rm/m_Nm1/m_Nm2
                 ' are left as they are.
                 If Not (Me.Text = Me.m_PreVal) Then

@@ -332,7 +332,7 @@ STEP_EXIT:
 
         Dim strPath As String
         Dim strKey As String
-        Dim strZinkei As String     '重複チェック時の表示人形
+        Dim strKinsiPgId As String     '重複チェック時の起動禁止プログラムID
         Dim strGamenNm As String    '重複チェック時の表示画面名
         Dim strErrMessage As String = "" '処理結果のエラーメッセージ
 
@@ -341,7 +341,7 @@ STEP_EXIT:
             '権限チェック
             Dim intSelNo As Integer
             strErrMessage = ""
-            strZinkei = ""
+            strKinsiPgId = ""
             strGamenNm = ""
 
             ' Surrounding spaces are removed before lookup. A blank ID does nothing, and Nothing
@@ -399,7 +399,7 @@ STEP_EXIT:
             ' The registration runs before Process.Start so that other screens and terminals see
             ' this program as in use. A positive result means a conflict, a negative result ends
             ' with whatever message strErrMessage already holds, and only 0 goes on to the launch.
-            Select Case FK01_FncEntry_PGID(PI_PgId, strZinkei, strGamenNm, strErrMessage, bolHyoujiNow)
+            Select Case FK01_FncEntry_PGID(PI_PgId, strKinsiPgId, strGamenNm, strErrMessage, bolHyoujiNow)
                 Case 0
                     'OK
                 Case Is > 0

@@ -129,7 +129,7 @@ Partial Module FK01
         '変数定義
         '-------------------------
         Dim uapRecSet As DataSet = Nothing
-        Dim neTmp As IntPtr
+        Dim hwndTmp As IntPtr
         Dim i As Integer
         Dim wp As WINDOWPLACEMENT
         Dim udtError As Com01Def.Com01Err
@@ -187,13 +187,13 @@ Partial Module FK01
                 i = 0
                 Do While i <= uapRecSet.Tables(0).Rows.Count - 1
                     '存在するレコードが正しい場合は処理を終了する。
-                    neTmp = New IntPtr(CInt(uapRecSet.Tables(0).Rows(i).Item("HWND")))
+                    hwndTmp = New IntPtr(CInt(uapRecSet.Tables(0).Rows(i).Item("HWND")))
                     ' GetWindowPlacement succeeds only for a live window, so handles left by
                     ' windows that have since closed are skipped. The first live handle wins and
                     ' is returned with 15.
                     wp.Length = System.Runtime.InteropServices.Marshal.SizeOf(wp)
-                    If GetWindowPlacement(neTmp, wp) Then
-                        PO_hwnd = neTmp
+                    If GetWindowPlacement(hwndTmp, wp) Then
+                        PO_hwnd = hwndTmp
                         FK01_FncCheckHyojiPG = 15       'さらに、この場合は起動エラーを返す
                         Exit Function
                     End If

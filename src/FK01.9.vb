@@ -23,7 +23,7 @@ Partial Public Module FK01
         '返り値            :0:Normal(処理成功)
         '                   :-255:Warning(処理失敗)
 
-        Dim c_pro As String
+        Dim strSQL As String
         Dim rtnDs As Com01Def.Com01Err
         ' Starting as Nothing lets the Finally tell whether the dataset was ever created before an
         ' exception.
@@ -203,20 +203,20 @@ Partial Public Module FK01
 
             '-----------------------------------------------------------
             '   SQL文の編集
-            c_pro = ""
-            c_pro = c_pro & "SELECT * FROM C15_UNYO "
-            c_pro = c_pro & " WHERE "
+            strSQL = ""
+            strSQL = strSQL & "SELECT * FROM C15_UNYO "
+            strSQL = strSQL & " WHERE "
             ' The empty PG_ID and TAN_CD conditions select only the company-wide rows, not rows
             ' tied to a program or user.
-            c_pro = c_pro & " PG_ID = '' AND "
-            c_pro = c_pro & " TAN_CD = '' AND "
+            strSQL = strSQL & " PG_ID = '' AND "
+            strSQL = strSQL & " TAN_CD = '' AND "
             ' Single quotes in the company code are doubled to keep the SQL literal intact. For
             ' example A'B is sent as 'A''B'.
-            c_pro = c_pro & " KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             '-----------------------------------------------------------
             '   データセット
             DsUnyoSet = New DataSet
-            rtnDs = gcnnMain.ExecuteAdapter(c_pro, DsUnyoSet, "")
+            rtnDs = gcnnMain.ExecuteAdapter(strSQL, DsUnyoSet, "")
             ' Both failure branches leave the return value at -255 with PO_ErrMsg set. The globals
             ' then hold only the defaults assigned above.
             If rtnDs < 0 Then

@@ -104,22 +104,22 @@ Partial Public Module FK02
                     wintRtn = 100
                 End If
             Else
-                Dim wstrFutansha As String
+                Dim wstrGaikokuFl As String
                 ' Bit flags: value 2 admits GAIKOKU_FL = 1 and value 1 admits GAIKOKU_FL = 0. For
                 ' 3 this appends AND ( SK.GAIKOKU_FL = 1 OR  SK.GAIKOKU_FL = 0 ); for 0 it adds
                 ' nothing. This applies only to the direct read, while the dialog gets the raw
                 ' value through the shared record.
                 If PI_GaikokuCheckOn <> 0 Then
-                    wstrFutansha = ""
+                    wstrGaikokuFl = ""
                     If (PI_GaikokuCheckOn And 2) > 0 Then
-                        wstrFutansha = " SK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Ari
+                        wstrGaikokuFl = " SK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Ari
                     End If
                     If (PI_GaikokuCheckOn And 1) > 0 Then
-                        If wstrFutansha <> "" Then wstrFutansha &= " OR "
-                        wstrFutansha &= " SK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Nashi
+                        If wstrGaikokuFl <> "" Then wstrGaikokuFl &= " OR "
+                        wstrGaikokuFl &= " SK.GAIKOKU_FL = " & Com01Def.Com01Def_gaikokuFlag.Nashi
                     End If
                     ' This is appended after the company test, so it must begin with AND.
-                    wstrSQL &= " AND (" & wstrFutansha & ") "
+                    wstrSQL &= " AND (" & wstrGaikokuFl & ") "
                 End If
 
                 wdstSIHSK = New DataSet

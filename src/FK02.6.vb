@@ -33,7 +33,7 @@ Public Function FK02_Search_Souko(ByVal PI_SoukoCd As String, _
     Dim enmErr As Com01Def.Com01Err
     Dim strSQLTxt As String
     Dim rsDB As DataSet = Nothing
-    Dim udt As FRM_FK02_002 = Nothing
+    Dim frmChild As FRM_FK02_002 = Nothing
     ' -255 stays the result on every path that neither sets a code nor returns early, including
     ' every exception caught below.
     Dim lngFK02_Search_Souko As Integer = -255
@@ -99,12 +99,12 @@ Public Function FK02_Search_Souko(ByVal PI_SoukoCd As String, _
             gusrFK02_Souko.JIGYOU_CD = PI_JigyouCd
 
             '検索リスト表示
-            udt = New FRM_FK02_002
-            udt.ShowDialog()
-            ' udt is set to Nothing right after, so the Finally block disposes it only when
+            frmChild = New FRM_FK02_002
+            frmChild.ShowDialog()
+            ' frmChild is set to Nothing right after, so the Finally block disposes it only when
             ' ShowDialog threw.
-            udt.Dispose()
-            udt = Nothing
+            frmChild.Dispose()
+            frmChild = Nothing
             If gblnFK02_Select = True Then
                 lngFK02_Search_Souko = 0
             Else
@@ -164,8 +164,8 @@ Public Function FK02_Search_Souko(ByVal PI_SoukoCd As String, _
         ' Each dispose is wrapped so a failure there cannot stop the message box below or change
         ' the return value.
         Try
-            If udt IsNot Nothing Then
-                udt.Dispose()
+            If frmChild IsNot Nothing Then
+                frmChild.Dispose()
             End If
         Catch ex As Exception
         End Try
@@ -208,7 +208,7 @@ Public Function FK02_Search_Tiku(ByVal PI_TikuCd As String,
     Dim enmErr As Com01Def.Com01Err
     Dim strSQLTxt As String
     Dim rsDB As DataSet = Nothing
-    Dim udt As FRM_FK02_002 = Nothing
+    Dim frmChild As FRM_FK02_002 = Nothing
     Dim lngFK02_Search_Tiku As Integer = -255
     Dim strMSG As String = ""
 
@@ -243,10 +243,10 @@ Public Function FK02_Search_Tiku(ByVal PI_TikuCd As String,
             gblnFK02_initCd = PI_TikuCd             '初期選択地区コード
 
             '検索リスト表示
-            udt = New FRM_FK02_002
-            udt.ShowDialog()
-            udt.Dispose()
-            udt = Nothing
+            frmChild = New FRM_FK02_002
+            frmChild.ShowDialog()
+            frmChild.Dispose()
+            frmChild = Nothing
             If gblnFK02_Select = True Then
                 lngFK02_Search_Tiku = 0
             Else
@@ -289,8 +289,8 @@ Public Function FK02_Search_Tiku(ByVal PI_TikuCd As String,
     Finally
 
         Try
-            If udt IsNot Nothing Then
-                udt.Dispose()
+            If frmChild IsNot Nothing Then
+                frmChild.Dispose()
             End If
         Catch ex As Exception
         End Try
@@ -332,7 +332,7 @@ Public Function FK02_Search_TokskBnr(ByVal PI_TokskBnrKbn As String,
     Dim enmErr As Com01Def.Com01Err
     Dim strSQLTxt As String
     Dim rsDB As DataSet = Nothing
-    Dim udt As FRM_FK02_002 = Nothing
+    Dim frmChild As FRM_FK02_002 = Nothing
     Dim lngFK02_Search_TokskBnr As Integer = -255
     Dim strMSG As String = ""
 
@@ -382,10 +382,10 @@ Public Function FK02_Search_TokskBnr(ByVal PI_TokskBnrKbn As String,
             gblnFK02_initCd = PI_TokskBnrCd     '初期選択得意先分類コード
 
             '検索リスト表示
-            udt = New FRM_FK02_002
-            udt.ShowDialog()
-            udt.Dispose()
-            udt = Nothing
+            frmChild = New FRM_FK02_002
+            frmChild.ShowDialog()
+            frmChild.Dispose()
+            frmChild = Nothing
             If gblnFK02_Select = True Then
                 lngFK02_Search_TokskBnr = 0
             Else
@@ -428,8 +428,8 @@ Public Function FK02_Search_TokskBnr(ByVal PI_TokskBnrKbn As String,
     Finally
 
         Try
-            If udt IsNot Nothing Then
-                udt.Dispose()
+            If frmChild IsNot Nothing Then
+                frmChild.Dispose()
             End If
         Catch ex As Exception
         End Try
@@ -471,7 +471,7 @@ Public Function FK02_Search_SirskBnr(ByVal PI_SirskBnrKbn As String,
     Dim enmErr As Com01Def.Com01Err
     Dim strSQLTxt As String
     Dim rsDB As DataSet = Nothing
-    Dim udt As FRM_FK02_002 = Nothing
+    Dim frmChild As FRM_FK02_002 = Nothing
     Dim lngFK02_Search_SirskBnr As Integer = -255
     Dim strMSG As String = ""
 
@@ -521,10 +521,10 @@ Public Function FK02_Search_SirskBnr(ByVal PI_SirskBnrKbn As String,
             gblnFK02_initCd = PI_SirskBnrCd     '初期選択仕入先分類コード
 
             '検索リスト表示
-            udt = New FRM_FK02_002
-            udt.ShowDialog()
-            udt.Dispose()
-            udt = Nothing
+            frmChild = New FRM_FK02_002
+            frmChild.ShowDialog()
+            frmChild.Dispose()
+            frmChild = Nothing
             If gblnFK02_Select = True Then
                 lngFK02_Search_SirskBnr = 0
             Else
@@ -567,8 +567,8 @@ Public Function FK02_Search_SirskBnr(ByVal PI_SirskBnrKbn As String,
     Finally
 
         Try
-            If udt IsNot Nothing Then
-                udt.Dispose()
+            If frmChild IsNot Nothing Then
+                frmChild.Dispose()
             End If
         Catch ex As Exception
         End Try
@@ -609,7 +609,7 @@ Public Function FK02_Search_HinBnr(ByVal PI_HinBnrKbn As String,
     Dim enmErr As Com01Def.Com01Err
     Dim strSQLTxt As String
     Dim rsDB As DataSet = Nothing
-    Dim udt As FRM_FK02_002 = Nothing
+    Dim frmChild As FRM_FK02_002 = Nothing
     Dim lngFK02_Search_HinBnr As Integer = -255
     Dim strMSG As String = ""
 
@@ -663,10 +663,10 @@ Public Function FK02_Search_HinBnr(ByVal PI_HinBnrKbn As String,
             gblnFK02_initCd = PI_HinBnrCd       '初期選択商品分類コード
 
             '検索リスト表示
-            udt = New FRM_FK02_002
-            udt.ShowDialog()
-            udt.Dispose()
-            udt = Nothing
+            frmChild = New FRM_FK02_002
+            frmChild.ShowDialog()
+            frmChild.Dispose()
+            frmChild = Nothing
             If gblnFK02_Select = True Then
                 lngFK02_Search_HinBnr = 0
             Else
@@ -711,8 +711,8 @@ Public Function FK02_Search_HinBnr(ByVal PI_HinBnrKbn As String,
     Finally
 
         Try
-            If udt IsNot Nothing Then
-                udt.Dispose()
+            If frmChild IsNot Nothing Then
+                frmChild.Dispose()
             End If
         Catch ex As Exception
         End Try
@@ -752,7 +752,7 @@ Public Function FK02_Search_SoukoBnr(ByVal PI_SoukoBnrCd As String,
     Dim enmErr As Com01Def.Com01Err
     Dim strSQLTxt As String
     Dim rsDB As DataSet = Nothing
-    Dim udt As FRM_FK02_002 = Nothing
+    Dim frmChild As FRM_FK02_002 = Nothing
     Dim lngFK02_Search_SoukoBnr As Integer = -255
     Dim strMSG As String = ""
 
@@ -787,10 +787,10 @@ Public Function FK02_Search_SoukoBnr(ByVal PI_SoukoBnrCd As String,
             gblnFK02_initCd = PI_SoukoBnrCd     '初期選択倉庫分類コード
 
             '検索リスト表示
-            udt = New FRM_FK02_002
-            udt.ShowDialog()
-            udt.Dispose()
-            udt = Nothing
+            frmChild = New FRM_FK02_002
+            frmChild.ShowDialog()
+            frmChild.Dispose()
+            frmChild = Nothing
             If gblnFK02_Select = True Then
                 lngFK02_Search_SoukoBnr = 0
             Else
@@ -833,8 +833,8 @@ Public Function FK02_Search_SoukoBnr(ByVal PI_SoukoBnrCd As String,
     Finally
 
         Try
-            If udt IsNot Nothing Then
-                udt.Dispose()
+            If frmChild IsNot Nothing Then
+                frmChild.Dispose()
             End If
         Catch ex As Exception
         End Try

@@ -460,7 +460,7 @@ Partial Public Module FK02
 
         ' Two modes. With PI_ShowDisp False the one code is read directly into gusrFK02_Kaisyu.
         ' With True, FRM_FK02_002 is opened with the same query minus the code filter.
-        Dim strMsg As String
+        Dim strSQL As String
         Dim dstWork As DataSet = Nothing
         Dim mdiFK02_002 As FRM_FK02_002 = Nothing
         ' Starts at -255, so any path that is neither a hit, a miss (15) nor a cancel (100)
@@ -486,23 +486,23 @@ Partial Public Module FK02
             '----------------------------
             ' SQL文の作成
             '----------------------------
-            strMsg = ""
-            strMsg = strMsg & "SELECT"
-            strMsg = strMsg & " KAISYU_CD AS BNR_CD, "
-            strMsg = strMsg & " KAISYU_NM AS BNR_NM "
-            strMsg = strMsg & "FROM"
-            strMsg = strMsg & " M23_KAISYU "
-            strMsg = strMsg & "WHERE"
+            strSQL = ""
+            strSQL = strSQL & "SELECT"
+            strSQL = strSQL & " KAISYU_CD AS BNR_CD, "
+            strSQL = strSQL & " KAISYU_NM AS BNR_NM "
+            strSQL = strSQL & "FROM"
+            strSQL = strSQL & " M23_KAISYU "
+            strSQL = strSQL & "WHERE"
             If PI_ShowDisp = False Then
                 ' Single quotes are doubled so a code containing one stays inside the literal: O'B
                 ' becomes 'O''B'. The trailing AND is completed by the next condition, giving e.g.
                 ' WHERE KAISYU_CD = 'A1' AND LINE_NO = 1 AND KAISYA_CD = '...'.
-                strMsg = strMsg & " KAISYU_CD = '" & Replace(PI_KaisyuCd, "'", "''") & "' AND"
+                strSQL = strSQL & " KAISYU_CD = '" & Replace(PI_KaisyuCd, "'", "''") & "' AND"
             End If
             ' LINE_NO = 1 applies in both modes, so only those rows are ever listed or read.
-            strMsg = strMsg & " LINE_NO = 1 AND "
+            strSQL = strSQL & " LINE_NO = 1 AND "
             ' Every query in this module is limited to the company code in gstrKaiCd.
-            strMsg = strMsg & " KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             '----------------------------
             ' データテーブルの初期化
             '----------------------------
@@ -515,7 +515,7 @@ Partial Public Module FK02
                 ' Reset before the dialog opens, so a True left over from an earlier lookup cannot
                 ' be taken as a selection here.
                 gblnFK02_Select = False
-                gstrFK02_Sql = strMsg
+                gstrFK02_Sql = strSQL
                 gblnFK02_initCd = PI_KaisyuCd
 
                 mdiFK02_002 = New FRM_FK02_002
@@ -536,7 +536,7 @@ Partial Public Module FK02
                 '----------------------------
                 ' SQL文の実行
                 '----------------------------
-                typErr = gcnnMain.ExecuteAdapter(strMsg, dstWork, "")
+                typErr = gcnnMain.ExecuteAdapter(strSQL, dstWork, "")
                 'データ読込失敗時
                 If typErr <> Com01Def.Com01Err.Ok Then
                     ' Inv is reported as 15 with no message. Every other error keeps -255, and its
@@ -618,7 +618,7 @@ Partial Public Module FK02
 
         ' Same two modes and status codes as FK02_Search_Kaisyu. In addition, a direct lookup
         ' returns the rate for the month PI_Ym in gusrFK02_Tuka.RATE.
-        Dim strMsg As String
+        Dim strSQL As String
         Dim dstWork As DataSet = Nothing
         Dim mdiFK02_002 As FRM_FK02_002 = Nothing
         Dim intRtn As Integer = -255
@@ -641,29 +641,29 @@ Partial Public Module FK02
             '----------------------------
             ' SQL文の作成
             '----------------------------
-            strMsg = ""
-            strMsg = strMsg & "SELECT"
-            strMsg = strMsg & " A.TUKA_CD, "
-            strMsg = strMsg & " A.TUKA_NM, "
-            strMsg = strMsg & " A.TUKA_KIGO, "
-            strMsg = strMsg & " A.TANKA_KETA, "
-            strMsg = strMsg & " A.KIN_KETA, "
+            strSQL = ""
+            strSQL = strSQL & "SELECT"
+            strSQL = strSQL & " A.TUKA_CD, "
+            strSQL = strSQL & " A.TUKA_NM, "
+            strSQL = strSQL & " A.TUKA_KIGO, "
+            strSQL = strSQL & " A.TANKA_KETA, "
+            strSQL = strSQL & " A.KIN_KETA, "
             ' A currency with no M66_RATE row for that month and company still comes back, with
             ' RATE 1. For example, a currency whose only rate row is for another month reads RATE
             ' = 1.
-            strMsg = strMsg & " IsNull(B.RATE, 1) AS RATE "
-            strMsg = strMsg & "FROM"
-            strMsg = strMsg & " M65_TUKA AS A "
-            strMsg = strMsg & " LEFT JOIN M66_RATE AS B ON "
+            strSQL = strSQL & " IsNull(B.RATE, 1) AS RATE "
+            strSQL = strSQL & "FROM"
+            strSQL = strSQL & " M65_TUKA AS A "
+            strSQL = strSQL & " LEFT JOIN M66_RATE AS B ON "
             ' The month and company conditions sit in the ON clause, not in WHERE, so they limit
             ' which rate row joins without dropping currencies that have none. The company code is
             ' matched both here and in WHERE, so a rate never comes from another company.
-            strMsg = strMsg & " B.TUKA_CD = A.TUKA_CD AND B.YM = '" & Replace(PI_Ym, "'", "''") & "' AND B.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "'"
-            strMsg = strMsg & "WHERE"
+            strSQL = strSQL & " B.TUKA_CD = A.TUKA_CD AND B.YM = '" & Replace(PI_Ym, "'", "''") & "' AND B.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "'"
+            strSQL = strSQL & "WHERE"
             If PI_ShowDisp = False Then
-                strMsg = strMsg & " A.TUKA_CD = '" & Replace(PI_TukaCd, "'", "''") & "' AND"
+                strSQL = strSQL & " A.TUKA_CD = '" & Replace(PI_TukaCd, "'", "''") & "' AND"
             End If
-            strMsg = strMsg & " A.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " A.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             '----------------------------
             ' データテーブルの初期化
@@ -672,7 +672,7 @@ Partial Public Module FK02
             If PI_ShowDisp = True Then
                 genmFK02_Mode = FK02Mode.Tuka
                 gblnFK02_Select = False
-                gstrFK02_Sql = strMsg
+                gstrFK02_Sql = strSQL
                 ' The trimmed code goes to the dialog only as its initial code; the list query
                 ' itself has no code filter.
                 gblnFK02_initCd = PI_TukaCd
@@ -692,7 +692,7 @@ Partial Public Module FK02
                 '----------------------------
                 ' SQL文の実行
                 '----------------------------
-                typErr = gcnnMain.ExecuteAdapter(strMsg, dstWork, "")
+                typErr = gcnnMain.ExecuteAdapter(strSQL, dstWork, "")
                 'データ読込失敗時
                 If typErr <> Com01Def.Com01Err.Ok Then
                     If typErr = Com01Def.Com01Err.Inv Then
@@ -770,7 +770,7 @@ Partial Public Module FK02
 
         ' Opens FRM_FK02_001 instead of FRM_FK02_002 in list mode. The status codes are the same
         ' as in FK02_Search_Kaisyu.
-        Dim strMsg As String
+        Dim strSQL As String
         Dim dstWork As DataSet = Nothing
         Dim mdiFK02_001 As FRM_FK02_001 = Nothing
         Dim intRtn As Integer = -255
@@ -791,7 +791,7 @@ Partial Public Module FK02
             '----------------------------
             ' SQL文の作成
             '----------------------------
-            strMsg = ""
+            strSQL = ""
             'PI_ShowDispがTrue(一覧表示)の場合は後で行数の制限がかかる為、
             'SELECT TOP 〜は指定しない
             If PI_ShowDisp = False Then
@@ -799,18 +799,18 @@ Partial Public Module FK02
                 ' M81_BUSYO AS BS WHERE BS.KAISYA_CD = '...' ", with no SELECT. Only the direct
                 ' lookup gets the SELECT keyword, so the text in gstrFK02_Sql differs in shape
                 ' from the other searches.
-                strMsg = strMsg & "SELECT"
+                strSQL = strSQL & "SELECT"
             End If
-            strMsg = strMsg & " BS.BUSYO_CD, "
-            strMsg = strMsg & " BS.BUSYO_NM, "
-            strMsg = strMsg & " BS.BUSYO_KM "
-            strMsg = strMsg & "FROM"
-            strMsg = strMsg & " M81_BUSYO AS BS "
-            strMsg = strMsg & "WHERE"
+            strSQL = strSQL & " BS.BUSYO_CD, "
+            strSQL = strSQL & " BS.BUSYO_NM, "
+            strSQL = strSQL & " BS.BUSYO_KM "
+            strSQL = strSQL & "FROM"
+            strSQL = strSQL & " M81_BUSYO AS BS "
+            strSQL = strSQL & "WHERE"
             If PI_ShowDisp = False Then
-                strMsg = strMsg & " BS.BUSYO_CD = '" & Replace(PI_BusyoCd, "'", "''") & "' AND"
+                strSQL = strSQL & " BS.BUSYO_CD = '" & Replace(PI_BusyoCd, "'", "''") & "' AND"
             End If
-            strMsg = strMsg & " BS.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " BS.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             '----------------------------
             ' データテーブルの初期化
             '----------------------------
@@ -820,7 +820,7 @@ Partial Public Module FK02
                 gblnFK02_Select = False
                 ' Unlike the other searches, gblnFK02_initCd is not set here, so it still holds
                 ' whatever the previous lookup left in it.
-                gstrFK02_Sql = strMsg
+                gstrFK02_Sql = strSQL
 
                 mdiFK02_001 = New FRM_FK02_001
                 mdiFK02_001.ShowDialog()
@@ -837,7 +837,7 @@ Partial Public Module FK02
                 '----------------------------
                 ' SQL文の実行
                 '----------------------------
-                typErr = gcnnMain.ExecuteAdapter(strMsg, dstWork, "")
+                typErr = gcnnMain.ExecuteAdapter(strSQL, dstWork, "")
                 'データ読込失敗時
                 If typErr <> Com01Def.Com01Err.Ok Then
                     If typErr = Com01Def.Com01Err.Inv Then
@@ -910,7 +910,7 @@ Partial Public Module FK02
 
         ' Same shape as FK02_Search_Kaisyu but against M07_MIT_TEKIYO, and without a LINE_NO
         ' filter.
-        Dim strMsg As String
+        Dim strSQL As String
         Dim dstWork As DataSet = Nothing
         Dim mdiFK02_002 As FRM_FK02_002 = Nothing
         Dim intRtn As Integer = -255
@@ -932,19 +932,19 @@ Partial Public Module FK02
             '----------------------------
             ' SQL文の作成
             '----------------------------
-            strMsg = ""
-            strMsg = strMsg & "SELECT"
+            strSQL = ""
+            strSQL = strSQL & "SELECT"
             ' Aliased to BNR_CD and BNR_NM so the read below uses the same column names as the
             ' collection-method lookup.
-            strMsg = strMsg & " MITTEKI_CD AS BNR_CD, "
-            strMsg = strMsg & " MITTEKI_NM AS BNR_NM "
-            strMsg = strMsg & "FROM"
-            strMsg = strMsg & " M07_MIT_TEKIYO  "
-            strMsg = strMsg & "WHERE"
+            strSQL = strSQL & " MITTEKI_CD AS BNR_CD, "
+            strSQL = strSQL & " MITTEKI_NM AS BNR_NM "
+            strSQL = strSQL & "FROM"
+            strSQL = strSQL & " M07_MIT_TEKIYO  "
+            strSQL = strSQL & "WHERE"
             If PI_ShowDisp = False Then
-                strMsg = strMsg & " MITTEKI_CD = '" & Replace(PI_MitTekiCd, "'", "''") & "' AND"
+                strSQL = strSQL & " MITTEKI_CD = '" & Replace(PI_MitTekiCd, "'", "''") & "' AND"
             End If
-            strMsg = strMsg & " KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             '----------------------------
             ' データテーブルの初期化
             '----------------------------
@@ -952,7 +952,7 @@ Partial Public Module FK02
             If PI_ShowDisp = True Then
                 genmFK02_Mode = FK02Mode.MitTekiyo
                 gblnFK02_Select = False
-                gstrFK02_Sql = strMsg
+                gstrFK02_Sql = strSQL
                 gblnFK02_initCd = PI_MitTekiCd
 
                 mdiFK02_002 = New FRM_FK02_002
@@ -970,7 +970,7 @@ Partial Public Module FK02
                 '----------------------------
                 ' SQL文の実行
                 '----------------------------
-                typErr = gcnnMain.ExecuteAdapter(strMsg, dstWork, "")
+                typErr = gcnnMain.ExecuteAdapter(strSQL, dstWork, "")
                 'データ読込失敗時
                 If typErr <> Com01Def.Com01Err.Ok Then
                     If typErr = Com01Def.Com01Err.Inv Then

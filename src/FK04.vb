@@ -28,7 +28,7 @@ Module FK04
         Dim intRet As Com01Def.Com01Err
         ' -255 stays as the result for a failed read or a caught exception; only the Inv path and
         ' the success path overwrite it.
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -62,7 +62,7 @@ Module FK04
             ElseIf intRet = Com01Def.Com01Err.Inv Then
                 ' This path returns 15 with PO_ErrMsg left empty, so a caller that only shows
                 ' PO_ErrMsg shows nothing here.
-                intCrntIdx = 15
+                intRtn = 15
                 Exit Try
             End If
 
@@ -76,7 +76,7 @@ Module FK04
                 CType(PO_CboBox(i), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             ' Frame 0 is this function itself, so the message ends with this module's type name
@@ -92,7 +92,7 @@ Module FK04
             End Try
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
 
@@ -110,7 +110,7 @@ Module FK04
         Dim i, j As Integer
         Dim myCboBox As Ctl_GcColorCombo
         Dim intCBCnt As Integer
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -152,7 +152,7 @@ Module FK04
                 PO_ErrMsg = "伝区マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf c = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
                 ' Unlike the unit list, this path sets a message as well as returning 15.
                 PO_ErrMsg = "伝区マスタにデータが登録されていません。"
                 Exit Try
@@ -166,7 +166,7 @@ Module FK04
                 CType(PO_CboBox(j), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -181,7 +181,7 @@ Module FK04
 
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     ''' <summary>
@@ -199,7 +199,7 @@ Module FK04
         Dim i, j As Integer
         Dim myCboBox As Ctl_GcColorCombo
         Dim intCBCnt As Integer
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -241,7 +241,7 @@ Module FK04
                 PO_ErrMsg = "伝区マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf c = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
                 PO_ErrMsg = "伝区マスタにデータが登録されていません。"
                 Exit Try
             End If
@@ -254,7 +254,7 @@ Module FK04
                 CType(PO_CboBox(j), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -269,7 +269,7 @@ Module FK04
 
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     ''' <summary>
@@ -286,7 +286,7 @@ Module FK04
         Dim intI As Integer
         Dim i As Integer
         Dim intRet As Com01Def.Com01Err
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -316,7 +316,7 @@ Module FK04
                 PO_ErrMsg = "事業所マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf intRet = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
                 PO_ErrMsg = "事業所マスタにデータが登録されていません。"
                 Exit Try
             End If
@@ -333,7 +333,7 @@ Module FK04
                 CType(PO_CboBox(i), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -345,7 +345,7 @@ Module FK04
             End Try
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     '***************************************
@@ -358,7 +358,7 @@ Module FK04
         Dim i, j As Integer
         Dim myCboBox As Ctl_GcColorCombo
         Dim intCBCnt As Integer
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -439,7 +439,7 @@ Module FK04
                 PO_ErrMsg = "商品種別マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf c = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
                 Exit Try
             End If
 
@@ -451,7 +451,7 @@ Module FK04
                 CType(PO_CboBox(j), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -466,7 +466,7 @@ Module FK04
 
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     ''' <summary>
@@ -483,7 +483,7 @@ Module FK04
         Dim i, j As Integer
         Dim myCboBox As Ctl_GcColorCombo
         Dim intCBCnt As Integer
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -517,7 +517,7 @@ Module FK04
                 PO_ErrMsg = "課税区分マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf c = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
                 PO_ErrMsg = "課税区分マスタにデータが登録されていません。"
                 Exit Try
             End If
@@ -530,7 +530,7 @@ Module FK04
                 CType(PO_CboBox(j), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -545,7 +545,7 @@ Module FK04
 
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     ''' <summary>
@@ -562,7 +562,7 @@ Module FK04
         Dim i, j As Integer
         Dim myCboBox As Ctl_GcColorCombo
         Dim intCBCnt As Integer
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -595,7 +595,7 @@ Module FK04
                 PO_ErrMsg = "課税区分マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf c = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
 
                 PO_ErrMsg = "課税区分マスタにデータが登録されていません。"
                 Exit Try
@@ -609,7 +609,7 @@ Module FK04
                 CType(PO_CboBox(j), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -624,7 +624,7 @@ Module FK04
 
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     ''' <summary>
@@ -718,7 +718,7 @@ Module FK04
         Dim i, j As Integer
         Dim myCboBox As Ctl_GcColorCombo
         Dim intCBCnt As Integer
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -750,7 +750,7 @@ Module FK04
                 PO_ErrMsg = "口座マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf c = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
                 Exit Try
             End If
 
@@ -762,7 +762,7 @@ Module FK04
                 CType(PO_CboBox(j), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -777,7 +777,7 @@ Module FK04
 
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     '***************************************
@@ -790,7 +790,7 @@ Module FK04
         Dim i, j As Integer
         Dim myCboBox As Ctl_GcColorCombo
         Dim intCBCnt As Integer
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -822,7 +822,7 @@ Module FK04
                 PO_ErrMsg = "敬称マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf c = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
                 Exit Try
             End If
 
@@ -834,7 +834,7 @@ Module FK04
                 CType(PO_CboBox(j), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -849,7 +849,7 @@ Module FK04
 
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     '***************************************
@@ -862,7 +862,7 @@ Module FK04
         Dim i, j As Integer
         Dim myCboBox As Ctl_GcColorCombo
         Dim intCBCnt As Integer
-        Dim intCrntIdx As Integer = -255
+        Dim intRtn As Integer = -255
 
         Try
             PO_ErrMsg = ""
@@ -895,7 +895,7 @@ Module FK04
                 PO_ErrMsg = "入金ｸﾞﾙｰﾌﾟの取得に失敗しました。"
                 Exit Try
             ElseIf c = Com01Def.Com01Err.Inv Then
-                intCrntIdx = 15
+                intRtn = 15
                 Exit Try
             End If
 
@@ -912,7 +912,7 @@ Module FK04
                 CType(PO_CboBox(j), Ctl_GcColorCombo).SelectedIndex = 0
             Next
 
-            intCrntIdx = 0
+            intRtn = 0
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -927,7 +927,7 @@ Module FK04
 
         End Try
 
-        Return intCrntIdx
+        Return intRtn
     End Function
 
     '-----------------------------------------------------------------------

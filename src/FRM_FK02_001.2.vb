@@ -486,7 +486,7 @@ Partial Public Class FRM_FK02_001
 		Dim strMsg As String = ""
 		Dim intRet As Integer
 		Dim strForm As String = Me.Name
-		Dim strSection As String
+		Dim strKey As String
 		Dim strRadBassui As String
 		Dim intKouseiParam As Integer
 		Dim intSyokeihiParam As Integer
@@ -511,53 +511,53 @@ Partial Public Class FRM_FK02_001
 			strRadBassui = 2
 		End If
 		' Every key carries the mode suffix, so each lookup kind keeps its own saved preferences.
-		strSection = "Bassui_" & m_iniFK02Mode
-		intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, strRadBassui)
+		strKey = "Bassui_" & m_iniFK02Mode
+		intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, strRadBassui)
 
-		strSection = "Sort_" & m_iniFK02Mode
-		intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, cboSortKey.SelectedIndex)
+		strKey = "Sort_" & m_iniFK02Mode
+		intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, cboSortKey.SelectedIndex)
 
-		strSection = "SortType_" & m_iniFK02Mode
-		intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, cboSortType.SelectedIndex)
+		strKey = "SortType_" & m_iniFK02Mode
+		intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, cboSortType.SelectedIndex)
 
 		' With all three checked, "0" is stored; otherwise the bit sum is stored: Nasi 1, Kansei
 		' 2, Set 4. For example, Kansei and Set give 6. With none checked the sum is also 0, so it
 		' reads back the same as all checked.
 		If chkKousei_Nasi.Checked And chkKousei_Kansei.Checked And chkKousei_Set.Checked Then
-			strSection = "KouseiParam_" & m_iniFK02Mode
-			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, "0")
+			strKey = "KouseiParam_" & m_iniFK02Mode
+			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, "0")
 		Else
 			intKouseiParam = 0
 			If chkKousei_Nasi.Checked Then intKouseiParam += 1
 			If chkKousei_Kansei.Checked Then intKouseiParam += 2
 			If chkKousei_Set.Checked Then intKouseiParam += 4
-			strSection = "KouseiParam_" & m_iniFK02Mode
-			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, intKouseiParam)
+			strKey = "KouseiParam_" & m_iniFK02Mode
+			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, intKouseiParam)
 		End If
 
 		' Both checked stores "0"; otherwise Off 1 + On 2. Only On gives 2, and none gives 0.
 		If chkSyokeihiOff.Checked And chkSyokeihiOn.Checked Then
-			strSection = "SyokeihiParam_" & m_iniFK02Mode
-			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, "0")
+			strKey = "SyokeihiParam_" & m_iniFK02Mode
+			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, "0")
 		Else
 			intSyokeihiParam = 0
 			If chkSyokeihiOff.Checked Then intSyokeihiParam += 1
 			If chkSyokeihiOn.Checked Then intSyokeihiParam += 2
-			strSection = "SyokeihiParam_" & m_iniFK02Mode
-			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, intSyokeihiParam)
+			strKey = "SyokeihiParam_" & m_iniFK02Mode
+			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, intSyokeihiParam)
 		End If
 
 		' Both checked stores "0"; otherwise No 1 + Yes 2, matching the mask read in the
 		' constructor.
 		If chkGaikoku_No.Checked And chkGaikoku_Yes.Checked Then
-			strSection = "GaikokuParam_" & m_iniFK02Mode
-			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, "0")
+			strKey = "GaikokuParam_" & m_iniFK02Mode
+			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, "0")
 		Else
 			intGaikokuParam = 0
 			If chkGaikoku_No.Checked Then intGaikokuParam += 1
 			If chkGaikoku_Yes.Checked Then intGaikokuParam += 2
-			strSection = "GaikokuParam_" & m_iniFK02Mode
-			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strSection, intGaikokuParam)
+			strKey = "GaikokuParam_" & m_iniFK02Mode
+			intRet = Com05_IniSet(gstrMyPgIniFullPath, strForm, strKey, intGaikokuParam)
 		End If
 	End Sub
 

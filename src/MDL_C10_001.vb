@@ -99,17 +99,17 @@ Module MDL_C10_001
                         w_Denbun = "A"
                 End Select
 
-                For w_JDate As Integer = 0 To w_KinouList.Count - 1
+                For w_Idx As Integer = 0 To w_KinouList.Count - 1
                     ' Only rows whose value was edited are written.
-                    If w_KinouList(w_JDate).UNYO_VAL <> w_KinouList(w_JDate).UNYO_VAL_New Then
+                    If w_KinouList(w_Idx).UNYO_VAL <> w_KinouList(w_Idx).UNYO_VAL_New Then
                         strSql = "UPDATE C15_UNYO SET "
-                        strSql = strSql & " UNYO_VAL = '" & SqlEsc(w_KinouList(w_JDate).UNYO_VAL_New) & "', "
+                        strSql = strSql & " UNYO_VAL = '" & SqlEsc(w_KinouList(w_Idx).UNYO_VAL_New) & "', "
                         strSql = strSql & " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
                         strSql = strSql & " INPMAN = '" & SqlEsc(FK01.gstrInpMan) & "', "
                         ' CNTER goes up by one on every save of the row.
                         strSql = strSql & " CNTER = CNTER+1 "
                         strSql = strSql & "WHERE "
-                        strSql = strSql & " UNYO_KEY = '" & SqlEsc(w_KinouList(w_JDate).UNYO_KEY) & "' AND "           '運用キー
+                        strSql = strSql & " UNYO_KEY = '" & SqlEsc(w_KinouList(w_Idx).UNYO_KEY) & "' AND "           '運用キー
                         strSql = strSql & " TAN_CD = '' AND "                    '担当者コード 
                         strSql = strSql & " PG_ID = 'Kinou' AND "   'プログラムID 
                         strSql = strSql & " KAISYA_CD = '" & SqlEsc(FK01.gstrKaiCd) & "' "   '会社コード 
@@ -119,7 +119,7 @@ Module MDL_C10_001
                         ' and rolls back the whole save.
                         If Not (ComErr = Com01Def.Com01Err.Ok And w_RowCnt = 1) Then
                             If w_RowCnt <> 1 Then
-                                PO_ErrMsg = "運用設定マスタにデータがありません（伝票機能 運用設定キー[" & w_KinouList(w_JDate).UNYO_KEY & "]）"
+                                PO_ErrMsg = "運用設定マスタにデータがありません（伝票機能 運用設定キー[" & w_KinouList(w_Idx).UNYO_KEY & "]）"
                             Else
                                 PO_ErrMsg = "運用設定マスタの更新に失敗しました（伝票機能）"
                             End If
@@ -132,11 +132,11 @@ Module MDL_C10_001
                         ' SIYO_KBN set to the new value. For example, "A,B" under slip code "5"
                         ' gives two updates. Entries are not trimmed, and "A,,B" also updates
                         ' KOUMOKU ''.
-                        If w_KinouList(w_JDate).BIKOU_3 <> "" Then
-                            For Each w_sCommon In Split(w_KinouList(w_JDate).BIKOU_3, ",")
+                        If w_KinouList(w_Idx).BIKOU_3 <> "" Then
+                            For Each w_sCommon In Split(w_KinouList(w_Idx).BIKOU_3, ",")
                                 strSql = "UPDATE C11_KOUMOKU "
                                 strSql = strSql & "SET"
-                                strSql = strSql & " SIYO_KBN = '" & SqlEsc(w_KinouList(w_JDate).UNYO_VAL_New) & "', "
+                                strSql = strSql & " SIYO_KBN = '" & SqlEsc(w_KinouList(w_Idx).UNYO_VAL_New) & "', "
                                 strSql = strSql & " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
                                 strSql = strSql & " INPMAN = '" & SqlEsc(FK01.gstrInpMan) & "',"
                                 strSql = strSql & " CNTER = CNTER + 1 "
